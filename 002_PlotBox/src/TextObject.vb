@@ -1,0 +1,50 @@
+Public Class TextObject
+    Inherits PropertyString
+#Region "Fields"
+    Public P As New Pxyz
+    Public Angle As Single
+    Public WillBeDrawn As Boolean
+#End Region
+#Region "Constructor"
+    Sub New()
+        ' The base constructor has already built a 10-point font. FontHeight 7 rebuilds it.
+        Settings()
+    End Sub
+#End Region
+#Region "Methods"
+    Private Sub Settings()
+        WillBeDrawn = True
+        FontHeight = 7
+
+    End Sub
+    
+    ''' <summary>
+    ''' Z of P is not copied. FontName and FontHeight rebuild the clone's own Font, but FontBrush
+    ''' ends up as the source's brush, so a later FontColor change on either object recolours both.
+    ''' </summary>
+    Public Function Clone() As TextObject
+
+        Dim T As New TextObject
+        With T
+            .P.X = P.X
+            .P.Y = P.Y
+            .Angle = Angle
+            .Text = Text
+            .Font = Font
+            .Mask = Mask
+            .MaskAlfa = MaskAlfa
+            .MaskColor = MaskColor
+            .WillDrawMask = WillDrawMask
+            .WillBeDrawn = WillBeDrawn
+            .FontName = FontName
+            .FontColor = FontColor
+            .FontBrush = FontBrush
+            .FontHeight = FontHeight
+            .FontFormat.Alignment = FontFormat.Alignment
+            .FontFormat.LineAlignment = FontFormat.LineAlignment
+        End With
+        Return T
+    End Function
+
+#End Region
+End Class
