@@ -73,6 +73,23 @@ Public Class Lxyz
     End Property
 
     ''' <summary>
+    ''' The line from P1 along this line's own direction, scaled to the length LengthMultiplyer.
+    ''' For example, (1,1)-(4,5) with multiplier 10 gives (1,1)-(7,9).
+    ''' </summary>
+    Public ReadOnly Property Item(Optional ByVal LengthMultiplyer As Single = 1) As Lxyz
+        Get
+            Dim L As Lxyz = New Lxyz
+            Dim a As Single = dx / Length * LengthMultiplyer
+            Dim b As Single = dy / Length * LengthMultiplyer
+            L.P1.X = P1.X
+            L.P1.Y = P1.Y
+            L.P2.X = P1.X + a
+            L.P2.Y = P1.Y + b
+            Return L
+        End Get
+    End Property
+
+    ''' <summary>
     ''' Same normal as NormalAtP1, but anchored at P2.
     ''' </summary>
     Public ReadOnly Property NormalAtP2(Optional ByVal LengthMultiplyer As Single = 1) As Lxyz

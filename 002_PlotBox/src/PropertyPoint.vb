@@ -9,7 +9,7 @@ Public Class PropertyPoint
     Public NameWillBeDrawn As Boolean
     Public Name As String
     Public MarkerPen As Pen
-    Public MarkerDiameter As Integer
+    Public MarkerDiameter As Single
     Public Font As Font
     Public FontFormat As StringFormat
     Public NameFontBrush As SolidBrush

@@ -18,6 +18,14 @@ Public Class IndataVariableObject
             LocalMultipSIToText = 1 / LocalMultipTextToSI
         End Set
     End Property
+    ''' <summary>
+    ''' Val in SI units. Example: Val 33 GPa with MultipTextToSI 10^9 gives 3.3E10 Pa.
+    ''' </summary>
+    Public ReadOnly Property Val_SI() As Double
+        Get
+            Return Val * LocalMultipTextToSI
+        End Get
+    End Property
     Private LocalMultipSIToText As Double
     Public ReadOnly Property MultipSIToText() As Double
         Get

@@ -415,8 +415,8 @@ Public Class MainForm
 		Dim Gr As System.Drawing.Graphics = Graphics.FromImage(Bmp)
 		Gr.SmoothingMode = SmoothingMode.HighQuality
 		Dim Logo As New SS_Logo
-		Gr.FillPath(Logo.FillBrushSymbol, Logo.Symbol(0, 0, SizeFactor:=0.6))
-		Gr.FillPath(Logo.FillBrushText, Logo.Text(0, 0, SizeFactor:=0.6))
+		Gr.FillPath(Logo.FillBrushSymbol, Logo.Symbol(0, 0, Scale:=0.6))
+		Gr.FillPath(Logo.FillBrushText, Logo.Text(0, 0, Scale:=0.6))
 
 		Gr.FillPath(Logo.FillBrushText, Logo.SSProdTM(10, 70, 1.0, 0.05))
 

@@ -211,7 +211,7 @@ Public Class PrintShop
 
         PrintHorizontalLineOverAllPaper(T)
         With PrintPEArgs.Graphics
-            .FillPath(SS_L.FillBrushSymbol, SS_L.Path(L, Row1Y, 0.7))
+            .FillPath(SS_L.FillBrushSymbol, SS_L.Symbol(L, Row1Y, 0.7))
             .FillPath(SS_L.FillBrushText, SS_L.Text(L, Row1Y, 0.7))
 
             .DrawString(Project, fnt, Brushes.Black, Lx2, Row1Y)

@@ -76,7 +76,7 @@ Public Class RockShoeCalculator
     ''' <remarks></remarks>
     Friend Sub SetSafetyCoeffcients(Optional ByVal GM0 As Double = 1.0)
         'read safety coeffcients
-        gM0 = GM0
+        Me.gM0 = GM0
         ' Read once per call, so SetSafetyCoeffcients must be called again whenever the level
         ' factor on the main form changes.
         gTot = RefForm.Calc.VerLevelFactor
