@@ -29,7 +29,6 @@ Partial Class ExpFrm
         '
         Me.RichTextBox1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.RichTextBox1.Name = "RichTextBox1"
-        Me.RichTextBox1.ReadOnly = True
         Me.RichTextBox1.TabIndex = 0
         Me.RichTextBox1.Text = ""
         '

@@ -193,14 +193,14 @@ Public Class MainForm
 	''' <summary>
 	''' This order sets the line order in a saved file and the order values are applied on
 	''' opening. Combo boxes come first, so Cb_ConcFill and its handlers run before the saved
-	''' Nud_CorrIn value is applied.
+	''' Nud_CorrIn and Cb_ConcClass values are applied.
 	''' </summary>
 	Private Sub CollectInputControls()
 		With InputComboBoxes
-			.Add(Cb_ConcClass)
 			.Add(Cb_PipeDim)
 			.Add(Cb_Steel)
 			.Add(Cb_ConcFill)
+			.Add(Cb_ConcClass)
 			.Add(Cb_StaightnessCheck)
 			.Add(Cb_VerifyingLevel)
 		End With

@@ -190,7 +190,7 @@ Public Class PrintShop
         With ParentRef
             Project = .InfoProjectNamePresentation & .Tb_ProjName.Text
             Engineer = .InfoEngineerNamePresentation & .Tb_Engineer.Text
-            If .InfoCalcualtionDatePresentation & .Tb_Date.Text = "" Then
+            If .Tb_Date.Text <> "" Then
                 Date_ = .InfoCalcualtionDatePresentation & .Tb_Date.Text
             Else
                 Date_ = Date.Today
