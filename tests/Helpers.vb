@@ -1,5 +1,8 @@
 Imports System.Reflection
 
+' Windows Forms and its drawing library are not made for several threads at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Answers the modal window that the code under test opens next: a timer of the modal loop finds
 ''' it among the open forms and hands it to the answer, which must close it.
