@@ -149,8 +149,8 @@ Public Class Geometric
     End Function
 
     ''' <summary>
-    ''' Uses strict inequalities, so P must lie strictly inside both bounding boxes. A horizontal or
-    ''' vertical segment has a zero-width box, so no point passes for it.
+    ''' Inclusive after rounding, so P may lie on the edge of either bounding box. A horizontal or
+    ''' vertical segment, such as an axis bound, has a zero-width box that P must lie on.
     ''' </summary>
     Public Function CheckIfPointIsInsideLimPoints(ByVal P As Pxyz, ByVal L1P1 As Pxyz, ByVal L1P2 As Pxyz, ByVal L2P1 As Pxyz, ByVal L2P2 As Pxyz) As Boolean
 
@@ -166,10 +166,10 @@ Public Class Geometric
             Dim y3 As Single = Math.Max(L2P1.Y, L2P2.Y)
 
             ' VB And does not short-circuit, so every comparison here is evaluated.
-            If (D1IsMoreThenD2(x1, P.X) And D1IsMoreThenD2(P.X, x0)) = False Or (D1IsMoreThenD2(y1, P.Y) And D1IsMoreThenD2(P.Y, y0)) = False Then
+            If (D1IsMoreOrEqualToD2(x1, P.X) And D1IsMoreOrEqualToD2(P.X, x0)) = False Or (D1IsMoreOrEqualToD2(y1, P.Y) And D1IsMoreOrEqualToD2(P.Y, y0)) = False Then
                 Return False
             Else
-                If (D1IsMoreThenD2(x3, P.X) And D1IsMoreThenD2(P.X, x2)) = False Or (D1IsMoreThenD2(y3, P.Y) And D1IsMoreThenD2(P.Y, y2)) = False Then
+                If (D1IsMoreOrEqualToD2(x3, P.X) And D1IsMoreOrEqualToD2(P.X, x2)) = False Or (D1IsMoreOrEqualToD2(y3, P.Y) And D1IsMoreOrEqualToD2(P.Y, y2)) = False Then
                     Return False
                 Else
                     Return True

@@ -30,7 +30,7 @@ Public Class Trace
     ''' <summary>
     ''' Number of decimal places used by R when comparing coordinates.
     ''' </summary>
-    Private TOL As Integer = 6
+    Private TOL As Integer = 3
     Sub New(ByVal Trans As Transformation)
         Try
             RefTrans = Trans
@@ -143,8 +143,9 @@ Public Class Trace
             Dim CrossingPoints As New List(Of TraceClipPoint)
             Dim LiBjCrossPoints As New List(Of Pxyz)
             ' Each pair of neighbouring points is one segment. With fewer than two points there
-            ' are no segments.
-            For i As Integer = 0 To TransformedPoints.Count - 2
+            ' are no segments. The last segment goes first, so crossings inserted after point i
+            ' leave the segments still to be searched where they were.
+            For i As Integer = TransformedPoints.Count - 2 To 0 Step -1
                 LiBjCrossPoints.Clear()
                 CrossingPoints.Clear()
                 FindAllBoundLineCrossingsForLiStoreInLiBjCrossPoints(i, Bounds, LiBjCrossPoints)
@@ -210,8 +211,9 @@ Public Class Trace
                 M.Name = "CP" & J.RefPointIndex.ToString & "," & Ic.ToString
 
                 M.PointOutSideBounds = False
-                ' A crossing that matches an existing point to TOL decimal places is skipped,
-                ' which avoids duplicates where a trace point lies on a bound.
+                ' A crossing that matches an existing point to TOL decimal places, the tolerance
+                ' the crossings are found with, is skipped, which avoids duplicates where a trace
+                ' point lies on a bound.
                 If Not (TransformedPoints.Exists(Function(x) R(x.X) = R(M.X) And R(x.Y) = R(M.Y))) Then
                     TransformedPoints.Insert(i + 1, M)
                     ' Points gets the same crossing at the same index, converted back to axis

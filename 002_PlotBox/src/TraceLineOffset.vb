@@ -187,6 +187,14 @@ Public Class TraceLineOffset
             SetOffsetDistance(D)
             'Load Lin from the trace lines in Trace
             CopyTracePointsToLIn(TraceIn)
+            ' A trace whose points all coincide has no direction to offset along, so its outline
+            ' is the square of side 2D around that point.
+            If LIn.Count = 1 Then
+                For Each C As PointF In {New PointF(-D, -D), New PointF(D, -D), New PointF(D, D), New PointF(-D, D)}
+                    Lout.Add(New Pxyz(LIn(0).X + C.X, LIn(0).Y + C.Y, 0))
+                Next
+                Exit Sub
+            End If
             LoadLInToLobjForwardAndBackward()
             'Create the Lout list
             LoadFisrtOffsetPointToLout()
@@ -254,8 +262,7 @@ Public Class TraceLineOffset
             Dim Lm As Lxyz, Ln As Lxyz, dx1 As Single, dy1 As Single, dx2 As Single, dy2 As Single
             Dim P3 As New Pxyz
             ' The search starts at i=0, which is always zero length, and looks for the first point
-            ' distinct from Lobj(0). If there is none, indexing past the end throws and no start
-            ' point is added.
+            ' distinct from Lobj(0). Offset has already handled a trace with no such point.
             For i As Integer = 0 To 10000
                 L = CreateLine(Lobj(0), Lobj(i))
                 If L.Length <> 0 Then
@@ -300,6 +307,8 @@ Public Class TraceLineOffset
                     L1Norm.P2.X -= dx1
                     L1Norm.P2.Y -= dy1
                     Lout.Add(L1Norm.P2)
+                    ' The second corner is at the turn as well, which is P1 of L2, not its far end.
+                    L2Norm = L2.NormalAtP1(d)
                     Ln = L2Norm.NormalAtP2(d)
                     Dim dx2 As Single = Ln.P2.X - Ln.P1.X
                     Dim dy2 As Single = Ln.P2.Y - Ln.P1.Y
