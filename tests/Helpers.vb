@@ -27,11 +27,21 @@ Module ModalWindows
     End Sub
 
     ''' <summary>
-    ''' The prompt of a message box, read from Mono's MessageBoxForm.
+    ''' The prompt of the last message box that AnswerNextMessageBox answered.
     ''' </summary>
-    Friend Function MessageText(ByVal F As Form) As String
-        Return CStr(F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F))
-    End Function
+    Friend LastMessage As String
+
+    ''' <summary>
+    ''' Answers the next message box with Result, keeping its prompt, read from Mono's
+    ''' MessageBoxForm, in LastMessage.
+    ''' </summary>
+    Friend Sub AnswerNextMessageBox(ByVal Result As DialogResult)
+        LastMessage = Nothing
+        AnswerNextModal(Sub(F)
+                            LastMessage = CStr(F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F))
+                            F.DialogResult = Result
+                        End Sub)
+    End Sub
 
     Friend Function AllControls(ByVal C As Control) As IEnumerable(Of Control)
         Return C.Controls.Cast(Of Control).SelectMany(Function(Child) {Child}.Concat(AllControls(Child)))

@@ -156,13 +156,9 @@ Public Class MainFormTests
         Using Frm As New MainForm
             Dim Defaults As String() = InputValues(Frm)
             SetCalculationInputs(Frm)
-            Dim Question As String = Nothing
-            AnswerNextModal(Sub(F)
-                                Question = MessageText(F)
-                                F.DialogResult = DialogResult.No
-                            End Sub)
+            AnswerNextMessageBox(DialogResult.No)
             Frm.NyttToolStripMenuItem.PerformClick()
-            Assert.Equal("Vill du spara indata för den här beräkningen först?", Question)
+            Assert.Equal("Vill du spara indata för den här beräkningen först?", LastMessage)
             Assert.Equal(Defaults, InputValues(Frm))
             Assert.EndsWith("'New File'", Frm.Text)
         End Using
@@ -210,13 +206,9 @@ Public Class MainFormTests
     <Fact>
     Public Sub ManualNamesAnExistingManualWhereItCannotBeOpened()
         Using Frm As New MainForm
-            Dim Message As String = Nothing
-            AnswerNextModal(Sub(F)
-                                Message = MessageText(F)
-                                F.DialogResult = DialogResult.OK
-                            End Sub)
+            AnswerNextMessageBox(DialogResult.OK)
             Frm.HjälpToolStripMenuItem.PerformClick()
-            Dim Lines As String() = Message.Split({vbCrLf}, StringSplitOptions.None)
+            Dim Lines As String() = LastMessage.Split({vbCrLf}, StringSplitOptions.None)
             Assert.Equal("Fel uppkom när hjälpfil skulle öppnas", Lines(0))
             Assert.Equal(Application.StartupPath & "\Manual.pdf", Lines(1))
             Dim ExeDir As String = IO.Path.GetDirectoryName(New Uri(GetType(MainForm).Assembly.CodeBase).LocalPath)
@@ -273,13 +265,9 @@ Public Class MainFormTests
     <Fact>
     Public Sub CtrlPShowsP()
         Using Frm As New MainForm
-            Dim Message As String = Nothing
-            AnswerNextModal(Sub(F)
-                                Message = MessageText(F)
-                                F.DialogResult = DialogResult.OK
-                            End Sub)
+            AnswerNextMessageBox(DialogResult.OK)
             CallPrivate(Frm, "OnKeyDown", New KeyEventArgs(Keys.P Or Keys.Control))
-            Assert.Equal("P", Message)
+            Assert.Equal("P", LastMessage)
         End Using
     End Sub
 
