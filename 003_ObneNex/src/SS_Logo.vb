@@ -75,6 +75,7 @@ Public Class SS_Logo
         LoadLogoSymbol()
         LoadLogoText()
         MergeSymbolAndTextToRefPath()
+        LoadSSProductText()
 
     End Sub
 
