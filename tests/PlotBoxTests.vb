@@ -53,8 +53,12 @@ Public Class PlotBoxTests
         Fig.TextList.LastItem.P.Y = 2.5
         Fig.xAxis.Grid.MajorGridWillDraw = True
         Fig.xAxis.Label.Text = "x / m"
+        Fig.yAxis.Ticks.NumberOfMajor.Val = 4
         Fig.ReDraw()
         Assert.True(Fig.xAxis.Min <= 0 AndAlso Fig.xAxis.Max >= 4 AndAlso Fig.yAxis.Min <= 1 AndAlso Fig.yAxis.Max >= 3)
+        Assert.InRange(Fig.yAxis.Ticks.StepMajor, Fig.yAxis.ValueRange / 4, Fig.yAxis.ValueRange / 2)
+        Assert.InRange(Fig.xAxis.Ticks.StepMajor, Fig.xAxis.ValueRange / 10, Fig.xAxis.ValueRange / 5)
+        Assert.Equal(StringFormatFlags.DirectionRightToLeft, New AxisLabel().FontFormat.FormatFlags)
         Assert.NotEmpty(Fig.xAxis.Ticks.TickMajorList)
         Assert.NotEmpty(Fig.yAxis.Ticks.TickTextList)
         Assert.NotEmpty(Fig.xAxis.Grid.MajorGridLines)
@@ -64,6 +68,7 @@ Public Class PlotBoxTests
         With Fig.TextList.TransformedList.Single
             Assert.Equal(Fig.Trans.AxisXToFigX(1), .P.X)
             Assert.Equal(Fig.Trans.AxisYToFigY(2.5), .P.Y)
+            Assert.NotSame(Fig.TextList.LastItem.FontBrush, .FontBrush)
         End With
     End Sub
 
@@ -77,6 +82,10 @@ Public Class PlotBoxTests
         Fig.ReDraw()
         Assert.Equal(3, Fig.PointCloudList.List(0).TransformedPoints.Count)
         Assert.True(Drawn(Fig.ObjectBitmap, FigPoint(Fig, 3, 4), Fig.FigureBackColor))
+        Dim Copy As PropertyPoint = Fig.PointCloudList.List(0).Points(1).ClonePropertyPoint
+        Assert.Equal(Fig.PointCloudList.List(0).Points(1).MarkerDiameter, Copy.MarkerDiameter)
+        Copy.Dispose()
+        Assert.Equal(Fig.PointCloudList.List(0).Points(1).MarkerColor, Fig.PointCloudList.List(0).Points(1).MarkerPen.Color)
     End Sub
 
     <Fact>
@@ -88,6 +97,11 @@ Public Class PlotBoxTests
         Fig.ReDraw()
         Assert.Equal(8, Polygon.Area)
         Assert.Equal(Color.Green.ToArgb, Fig.ObjectBitmap.GetPixel(FigPoint(Fig, 2, 1).X, FigPoint(Fig, 2, 1).Y).ToArgb)
+        ' A vertex on a straight edge keeps the selection outline beside the polygon.
+        Fig.PolygonFactory.LoadAPolygonToMPO(New Single() {0, 2, 4, 4, 0, 0}, New Single() {0, 0, 0, 2, 2, 0})
+        Fig.ReDraw()
+        Dim Outline As RectangleF = Fig.PolygonList.List(1).GP.GetBounds
+        Assert.True(Outline.Left > FigPoint(Fig, 0, 0).X - 5 AndAlso Outline.Top > FigPoint(Fig, 0, 2).Y - 5, Outline.ToString)
     End Sub
 
     <Fact>
@@ -119,6 +133,9 @@ Public Class PlotBoxTests
             For Each P As Point In {New Point(100, 50), New Point(460, 450)}
                 Assert.False(Drawn(Page, P, Color.White))
             Next
+            Fig.INVERSE_Y_AXIS = True
+            Fig.ReDraw()
+            Assert.Equal(Fig.XYBounds.yMin, Fig.Trans.AxisYToFigY(Fig.yAxis.Min), 3)
         End Using
     End Sub
 
@@ -131,7 +148,9 @@ Public Class PlotBoxTests
 
         Dim OnTrace As Point = FigPoint(Fig, 2, 2)
         CallPrivate(Fig, "OnMouseDown", MouseAt(OnTrace))
+        Dim Shown As Image = Fig.Image
         CallPrivate(Fig, "OnMouseClick", MouseAt(OnTrace))
+        Assert.Throws(Of ArgumentException)(Function() Shown.Width)
         Assert.True(Differs(Fig.Image, Fig.ObjectBitmap, New Rectangle(OnTrace.X + 3, OnTrace.Y - 20, 40, 18)), "coordinates")
         Dim Beside As Point = FigPoint(Fig, 1, 1)
         Assert.True(Differs(Fig.Image, Fig.ObjectBitmap, New Rectangle(Beside.X - 4, Beside.Y - 4, 8, 8)), "trace outline")
@@ -173,7 +192,7 @@ Public Class PlotBoxTests
         Using Options As OptionsForm = Fig.OptionsForm
             Dim XValues As Collection = PrivateField(Options, "GrpBoxXTicksValuesControls")
             CType(XValues("XLineMin"), TextBox).Text = "2"
-            CType(XValues("XLineMax"), TextBox).Text = "6"
+            CType(XValues("XLineMax"), TextBox).Text = "6,5"
             CType(PrivateField(Options, "XAxisTextBoxControls")("TbXAxisLabel"), TextBox).Text = "Tid / s"
             CType(PrivateField(Options, "ChbXGridMajor"), CheckBox).Checked = True
             CType(PrivateField(Options, "ColDia"), ColorDialog).Color = Color.Yellow
@@ -182,7 +201,7 @@ Public Class PlotBoxTests
             CType(PrivateField(Options, "BtnOK"), Button).PerformClick()
         End Using
         Assert.Equal(2.0F, Fig.xAxis.Min)
-        Assert.Equal(6.0F, Fig.xAxis.Max)
+        Assert.Equal(6.5F, Fig.xAxis.Max)
         Assert.Equal("Tid / s", Fig.xAxis.Label.Text)
         Assert.NotEmpty(Fig.xAxis.Grid.MajorGridLines)
         Assert.Equal(Color.Yellow.ToArgb, Fig.FigureBackColor.ToArgb)
@@ -204,6 +223,13 @@ Public Class PlotBoxTests
         Fig.AXISSQUAREFLAG = True
         Fig.ReDraw()
         Assert.Equal(Fig.xAxis.Max, Fig.yAxis.Max)
+        ' Data of one negative or zero value still get bounds on both sides of it.
+        For Each Y As Single In {-3.0F, 0.0F}
+            Dim Flat As Figure = NewFigure()
+            Flat.TraceFactory.LoadTrace({1.0F, 2.0F}, {Y, Y}, "T")
+            Flat.ReDraw()
+            Assert.True(Flat.yAxis.Min < Y AndAlso Flat.yAxis.Max > Y, Flat.yAxis.Min & " " & Flat.yAxis.Max)
+        Next
     End Sub
 
     <Fact>
@@ -243,6 +269,16 @@ Public Class PlotBoxTests
         Single_.Offset(Fig.TraceList.List(1), 5)
         Assert.Equal(4, Single_.Lout.Count)
         Assert.All(Single_.Lout, Sub(P) Assert.Equal(5.0, Math.Abs(P.X - Fig.Trans.AxisXToFigX(3)), 3))
+
+        ' A loop that ends at its start is outlined along its closing segment as well.
+        Fig.TraceFactory.LoadTrace({0.0, 4, 2, 0}, {0.0, 0, 3, 0}, "Slinga")
+        Fig.ReDraw()
+        Dim Loop_ As New TraceLineOffset
+        Loop_.Offset(Fig.TraceList.List(2), 5)
+        Using Path As New Drawing2D.GraphicsPath
+            Path.AddPolygon(Loop_.Lout.Select(Function(P) P.GetPointF).ToArray)
+            Assert.True(Path.IsVisible(FigPoint(Fig, 1, 1.5)))
+        End Using
     End Sub
 
     Private Shared Function DistanceToSegment(ByVal P As Pxyz, ByVal L As TraceLine) As Double

@@ -92,7 +92,7 @@ Public Class AxesFactory
                 ' plot box.
                 .Trans.xT = .Origo.X + .xPad.LOW - .xAxis.Min * .Trans.xS
                 If Me.RefFig.INVERSE_Y_AXIS Then
-                    .Trans.yT = .yPad.HIGH - .yAxis.Min * .Trans.yS
+                    .Trans.yT = .Origo.Y + .yPad.HIGH - .yAxis.Min * .Trans.yS
                 Else
                     ' Chosen so that Min * yS + yT equals the bottom edge of the plot box, the
                     ' same value as XYBounds.yMax.
@@ -272,10 +272,10 @@ Public Class AxesFactory
         Dim NiceValueStep As Single     ' The nice step value
 
         ValueRange = Max - Min          ' How large is the data
-        ' With equal min and max the range is zero, so the step is taken from the value itself to
-        ' avoid a zero step.
+        ' With equal min and max the range is zero, so the step is taken from the size of the
+        ' value itself, or from 1 for zero as on an empty figure, to avoid a zero or negative step.
         If ValueRange = 0 Then
-            RawValueStep = Max / TargetSteps
+            RawValueStep = If(Max = 0, 1.0F, Math.Abs(Max)) / TargetSteps
         Else
             RawValueStep = ValueRange / TargetSteps      ' Setting the tick steps that divide the full data axis into TargetSteps parts
         End If
@@ -455,7 +455,7 @@ Public Class AxesFactory
                 ' counts are derived from the given steps, e.g. range 30 with major step 3 gives
                 ' 10 major ticks, and major step 3 with minor step 0.6 gives 5 minor divisions.
                 If .Ticks.ChangeTicksByNumberOfTicks Then
-                    .Ticks.StepMajor = SetNiceTickStep(.Min, .Max, Me.XTargetMajorTickSteps)
+                    .Ticks.StepMajor = SetNiceTickStep(.Min, .Max, If(AxisRef Is Me.RefFig.yAxis, Me.YTargetMajorTickSteps, Me.XTargetMajorTickSteps))
                     .Ticks.StepMinor = .Ticks.StepMajor / .Ticks.NumberOfMinorDividingMajor
                 Else
                     .Ticks.NumberOfMajor.Val = Math.Truncate(.ValueRange / .Ticks.StepMajor)

@@ -38,12 +38,14 @@ Public Class AxisLabel
             WillBeDrawn = True
 
             Text = "Axis / unit"
-            Direction = "x"
             FontHeight = 10
 
+            FontFormat.Dispose()
             FontFormat = New StringFormat
             FontFormat.Alignment = StringAlignment.Center
             FontFormat.LineAlignment = StringAlignment.Near
+            ' Set on the new format, so its flags and line alignment are the ones kept.
+            Direction = "x"
         Catch ex As Exception : ErrorMessageBox(ex) : End Try
     End Sub
 

@@ -56,6 +56,7 @@ Public Class BarObject : Implements IDisposable
 
         'Name
         NewBar.Name.Text = Name.Text
+        NewBar.Name.WillDrawMask = Name.WillDrawMask
         'Bar
         For i As Integer = 0 To 3
             ' PointF is a structure, so the clone holds its own corner values.

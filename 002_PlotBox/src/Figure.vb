@@ -653,11 +653,13 @@ Public Class Figure
     End Sub
     ''' <summary>
     ''' Each mouse action starts by showing a fresh copy of ObjectBitmap, so the stored plot is
-    ''' never the Image object being shown.
+    ''' never the Image object being shown. The copy shown before is disposed.
     ''' </summary>
     Private Sub RefreshPlot()
         Try
+            Dim Shown As Image = Me.Image
             Me.Image = CType(Me.ObjectBitmap.Clone, System.Drawing.Bitmap)
+            If Shown IsNot Nothing AndAlso Shown IsNot Me.ObjectBitmap Then Shown.Dispose()
 
         Catch Ex As Exception
             ErrorHandler.ErrorMessageBox(Ex)

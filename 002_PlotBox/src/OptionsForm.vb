@@ -932,8 +932,10 @@ Public Class OptionsForm
             Dim TempControl As Object = ControlCollection.Item(Key)
 
             If TypeOf TempControl Is TextBox Then
-                ' Uses the same Val parsing as above, narrowed to Single.
-                Var = Val(CType(TempControl, TextBox).Text)
+                ' Uses the same Val parsing as above, narrowed to Single. A comma is read as the
+                ' decimal point, so "0,5", as the boxes show it where a comma is the decimal mark,
+                ' gives 0.5.
+                Var = Val(CType(TempControl, TextBox).Text.Replace(",", "."))
             End If
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)

@@ -169,6 +169,7 @@ Implements IDisposable
 
             End With
         Catch ex As Exception
+            ErrorHandler.ErrorMessageBox(ex)
         End Try
     End Sub
     Public Sub DrawTracePoint(ByVal Point As TracePoint)
@@ -416,6 +417,7 @@ Implements IDisposable
             ' comma is the decimal mark.
             Dim S As String = CStr(Math.Round(XY.X, CoordValueDecimals)) & ";" & Math.Round(XY.Y, CoordValueDecimals).ToString
             DrawTextAboveImage(G, S, P.X + 5, P.Y - TextOffset, F, B, SF, Color.Black)
+            G.Dispose()
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
         End Try

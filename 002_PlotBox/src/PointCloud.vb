@@ -51,13 +51,13 @@ Public Class PointCloud
             Name = "Points"
             LocalGPOffset = 5
             WillMakePath = True
-            ' The pen stays white until GPPenColor is assigned. LocalGPPenColor below is only
-            ' stored and is not applied to the pen here.
+            ' The pen is made white and then takes LocalGPPenColor, width and dash style below.
             GPLinePen = New Pen(Color.FromArgb(255, 255, 255, 255))
             GPTextBrush = New SolidBrush(Color.FromArgb(255, 0, 0, 0))
             LocalGPPenColor = Color.FromArgb(255, 50, 255, 50)
             LocalGPPenWidth = 2
             LocalGPDashStyle = DashStyle.Solid
+            GPLinePen.Color = LocalGPPenColor
             GPLinePen.Width = LocalGPPenWidth
             GPLinePen.DashStyle = LocalGPDashStyle
             ClipPointsWithAxesBounds = True
@@ -102,6 +102,7 @@ Public Class PointCloud
                     ' Y-2). For odd sizes the circle is centred to within half a pixel.
                     NewP.AddEllipse(P.X - LocalGPOffset \ 2, P.Y - LocalGPOffset \ 2, LocalGPOffset, LocalGPOffset)
                     GP.AddPath(NewP, True)
+                    NewP.Dispose()
                 Next
             End If
         Catch ex As Exception

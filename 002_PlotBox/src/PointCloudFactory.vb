@@ -41,9 +41,8 @@ Public Class PointCloudFactory
 
         Try
             ' The loop runs over X only, so extra Y values are ignored. If Y is shorter, the
-            ' indexing throws and the catch returns the points added so far, with colour, width
-            ' and name still unset; that cloud is still added to the list. An empty X gives an
-            ' empty cloud.
+            ' indexing error goes on to LoadPointCloud, which shows it and adds no cloud. An
+            ' empty X gives an empty cloud.
             For i As Integer = 0 To UBound(X)
                 Dim PcP As New PointCloudPoint
                 PcP.X = X(i)
@@ -62,8 +61,7 @@ Public Class PointCloudFactory
 
             Return P
         Catch ex As Exception
-            ErrorMessageBox(ex)
-            Return P
+            Throw
         End Try
     End Function
 
@@ -88,8 +86,7 @@ Public Class PointCloudFactory
 
             Return P
         Catch ex As Exception
-            ErrorMessageBox(ex)
-            Return P
+            Throw
         End Try
     End Function
 #End Region

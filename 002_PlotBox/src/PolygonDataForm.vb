@@ -22,6 +22,8 @@ Public Class PolygonDataForm
 
     Public Sub New(ByRef P As PbPolygon, ByVal Position As Point)
         Try
+            ' The designer's settings come first, so SetMySettings' size and title replace its own.
+            InitializeComponent()
             ' The form is kept hidden while building. SetMySettings makes it visible again before
             ' the tables are loaded.
             Visible = False

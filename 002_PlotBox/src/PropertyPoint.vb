@@ -19,7 +19,8 @@ Public Class PropertyPoint
     Private LocalNameColor As Color
     Private LocalPenWidth As Integer
     ''' <summary>
-    ''' Clones share MarkerPen, so disposing one point disposes the pen of its clones too.
+    ''' TracePoint and PbPolyPoint clones share MarkerPen, so disposing one of those points disposes
+    ''' the pen of its clones too.
     ''' </summary>
     Sub Dispose() Implements IDisposable.Dispose
         MarkerPen.Dispose()
@@ -34,9 +35,10 @@ Public Class PropertyPoint
 
             ' Initializer order matters. This class creates no pen or brush on construction, so
             ' MarkerPen and NameFontBrush must be assigned before the setters that write into
-            ' them. The clone shares the source's MarkerPen and gets no Font or FontFormat.
+            ' them. The clone gets its own MarkerPen, Font and FontFormat, so it can be disposed
+            ' on its own.
             Dim P As New PropertyPoint With {.X = X, .Y = Y, .Z = Z, _
-         .MarkerPen = MarkerPen, _
+         .MarkerPen = New Pen(MarkerColor), _
          .PenDashStyle = PenDashStyle, _
          .MarkerColor = MarkerColor, _
          .PenWidth = PenWidth, _
@@ -49,6 +51,9 @@ Public Class PropertyPoint
                 .MarkerWillBeDrawn = Me.MarkerWillBeDrawn
                 .NameWillBeDrawn = Me.NameWillBeDrawn
                 .Name = Me.Name
+                .MarkerDiameter = Me.MarkerDiameter
+                .Font = CType(Me.Font.Clone, Font)
+                .FontFormat = CType(Me.FontFormat.Clone, StringFormat)
             End With
             Return P
         Catch ex As Exception

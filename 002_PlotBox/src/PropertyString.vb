@@ -35,10 +35,6 @@ Public Class PropertyString
 #End Region
 
 #Region "Methods"
-    ''' <summary>
-    ''' TextObject.Clone hands its FontBrush to the clone, so disposing either text disposes the
-    ''' brush both use.
-    ''' </summary>
     Sub Dispose() Implements System.IDisposable.Dispose
         Font.Dispose()
         FontFormat.Dispose()

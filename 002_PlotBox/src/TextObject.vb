@@ -19,8 +19,8 @@ Public Class TextObject
     End Sub
     
     ''' <summary>
-    ''' Z of P is not copied. FontName and FontHeight rebuild the clone's own Font, but FontBrush
-    ''' ends up as the source's brush, so a later FontColor change on either object recolours both.
+    ''' Z of P is not copied. FontName and FontHeight rebuild the clone's own Font, and the clone's
+    ''' own FontBrush takes the source's colour, so either object can be recoloured or disposed alone.
     ''' </summary>
     Public Function Clone() As TextObject
 
@@ -38,7 +38,7 @@ Public Class TextObject
             .WillBeDrawn = WillBeDrawn
             .FontName = FontName
             .FontColor = FontColor
-            .FontBrush = FontBrush
+            .FontBrush.Color = FontBrush.Color
             .FontHeight = FontHeight
             .FontFormat.Alignment = FontFormat.Alignment
             .FontFormat.LineAlignment = FontFormat.LineAlignment

@@ -75,7 +75,7 @@ Public Class TraceColors
             ' and an empty Color is returned.
             NextNormalTraceColor = NormalColorList(CurrentNormalTraceColorIndex)
             CurrentNormalTraceColorIndex += 1
-            If CurrentNormalTraceColorIndex = NormalColorList.Count - 1 Then
+            If CurrentNormalTraceColorIndex = NormalColorList.Count Then
                 CurrentNormalTraceColorIndex = 0
             End If
         Catch ex As Exception : ErrorMessageBox(ex) : End Try
@@ -86,8 +86,9 @@ Public Class TraceColors
     ''' </summary>
     Public Function RandomRGBColor() As Color
         ' Ran is shared by every call, so successive colours come from one sequence rather than
-        ' from freshly seeded generators.
-        Return Color.FromArgb(255, Ran.Next(0, 255), Ran.Next(0, 255), Ran.Next(0, 255))
+        ' from freshly seeded generators. The upper bound of Next is exclusive, so 256 lets a
+        ' channel reach 255.
+        Return Color.FromArgb(255, Ran.Next(0, 256), Ran.Next(0, 256), Ran.Next(0, 256))
     End Function
 
 End Class

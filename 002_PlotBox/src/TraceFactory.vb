@@ -59,8 +59,7 @@ Public Class TraceFactory
 
         Try
             ' The loop runs over X only, so extra Y values are ignored. If Y is shorter, the
-            ' indexing throws and the catch returns the points added so far, with colour, width
-            ' and name unset; that trace is still added.
+            ' indexing error goes on to LoadTrace, which shows it and adds no trace.
             For i As Integer = 0 To UBound(X)
                 Dim TP As New TracePoint
                 TP.X = X(i)
@@ -80,8 +79,7 @@ Public Class TraceFactory
 
             Return P
         Catch ex As Exception
-            ErrorMessageBox(ex)
-            Return P
+            Throw
         End Try
     End Function
 
@@ -106,8 +104,7 @@ Public Class TraceFactory
 
             Return P
         Catch ex As Exception
-            ErrorMessageBox(ex)
-            Return P
+            Throw
         End Try
     End Function
 #End Region

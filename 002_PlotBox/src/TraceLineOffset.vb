@@ -144,8 +144,9 @@ Public Class PolygonOffset
             Dim L2Dy As Single = L2.P1.Y - L2.P2.Y
             '2. Find the point where line L1 and L2 intersect, no point if the determinant is zero.
             Dim Det As Single = L1Dx * L2Dy - L1Dy * L2Dx
-            ' For parallel lines, the new unset Pxyz is returned and still gets added to Lout.
-            If Math.Round(Det, TOL) = 0 Then Return P
+            ' Parallel lines, such as the edges on either side of a vertex on a straight edge,
+            ' meet where the first moved line ends, the moved shared vertex.
+            If Math.Round(Det, TOL) = 0 Then Return L1.P2
             Dim DK1 As Single = L1.P1.X * L1.P2.Y - L1.P1.Y * L1.P2.X
             Dim DK2 As Single = L2.P1.X * L2.P2.Y - L2.P1.Y * L2.P2.X
             P.X = (DK1 * L2Dx - DK2 * L1Dx) / Det
@@ -224,16 +225,16 @@ Public Class TraceLineOffset
             'The use of Object L is an attempt to avoid adding the same point more than once, in x or y
             For Each l As TraceLine In T.TransformedLines
                 Dim NewP As New Pxyz With {.X = l.P1.X, .Y = l.P1.Y}
-                ' A point is dropped if it matches any earlier point to TOL decimals, not just the
-                ' previous one, so a trace that revisits a location loses that vertex.
-                If Me.LIn.Exists(Function(P As Pxyz) R(P.X, TOL) = R(NewP.X, TOL) And R(P.Y, TOL) = R(NewP.Y, TOL)) = False Then
+                ' A point is dropped only if it matches the previous point to TOL decimals, so a
+                ' trace that returns to an earlier location, such as a closed loop, keeps it.
+                If Me.LIn.Skip(Me.LIn.Count - 1).Any(Function(P As Pxyz) R(P.X, TOL) = R(NewP.X, TOL) And R(P.Y, TOL) = R(NewP.Y, TOL)) = False Then
                     Me.LIn.Add(NewP)
                 End If
             Next
             'Add the last point also
             Dim NewEndP As New Pxyz With {.X = T.TransformedLines(T.TransformedLines.Count - 1).P2.X,
                                           .Y = T.TransformedLines(T.TransformedLines.Count - 1).P2.Y}
-            If Me.LIn.Exists(Function(P As Pxyz) R(P.X, TOL) = R(NewEndP.X, TOL) And R(P.Y, TOL) = R(NewEndP.Y, TOL)) = False Then
+            If Me.LIn.Skip(Me.LIn.Count - 1).Any(Function(P As Pxyz) R(P.X, TOL) = R(NewEndP.X, TOL) And R(P.Y, TOL) = R(NewEndP.Y, TOL)) = False Then
                 Me.LIn.Add(NewEndP)
             End If
 
