@@ -61,6 +61,11 @@ Public Class CalculationTests
             Assert.EndsWith("(Bergsko(GEO)=274kN)", Frm.Tb_Res0.Text)
             Frm.Cb_PipeDim.SelectedItem = "88.9x6.3"
             Assert.EndsWith(" kN " & vbCrLf, Frm.Tb_Res0.Text)
+            ' A larger load eccentricity on the dowel lowers its capacity.
+            Dim DovelULS As Double = Frm.RockShoeCalc.RdDovelULS
+            Frm.RockShoeCalc.SetLoadExcentricity(0.2)
+            Frm.RockShoeCalc.CalcRd()
+            Assert.True(Frm.RockShoeCalc.RdDovelULS < DovelULS)
             Frm.Cb_PipeDim.SelectedItem = "273.0x10.0"
             Assert.EndsWith("Standardbergsko saknas för denna dimension.", Frm.Tb_Res0.Text)
         End Using

@@ -51,6 +51,12 @@ Public Class MainFormTests
                 Assert.True(Val(Line.Split("="c)(1)) > 0, Line)
             Next
         End Using
+        ' The logo's outlines read the same each time, and the slanted mark starts at its x.
+        Dim Logo As New SS_Logo
+        Assert.Equal(Logo.Symbol(0, 0, 0.6).GetBounds, Logo.Symbol(0, 0, 0.6).GetBounds)
+        Dim Mark As RectangleF = Logo.SSProdTM(10, 70, 1.0, 0.05).GetBounds
+        Assert.Equal(Mark, Logo.SSProdTM(10, 70, 1.0, 0.05).GetBounds)
+        Assert.InRange(Mark.Left, 10.0F, 10.5F)
     End Sub
 
     <Fact>
@@ -161,6 +167,24 @@ Public Class MainFormTests
             Assert.Equal("Vill du spara indata för den här beräkningen först?", LastMessage)
             Assert.Equal(Defaults, InputValues(Frm))
             Assert.EndsWith("'New File'", Frm.Text)
+
+            ' Yes, then a cancelled Save As: the calculation stays.
+            SetCalculationInputs(Frm)
+            Dim Altered As String() = InputValues(Frm)
+            AnswerNextModal(Sub(F)
+                                F.DialogResult = DialogResult.Yes
+                                AnswerNextModal(Sub(D) D.DialogResult = DialogResult.Cancel)
+                            End Sub)
+            Frm.NyttToolStripMenuItem.PerformClick()
+            Assert.Equal(Altered, InputValues(Frm))
+            ' Saved and not altered since: that earlier Yes saves nothing more.
+            Dim Path As String = NewFile("new.scp")
+            AnswerNextModal(Sub(F) AnswerFileDialog(F, Path))
+            Frm.SparaSomToolStripMenuItem.PerformClick()
+            IO.File.Delete(Path)
+            Frm.NyttToolStripMenuItem.PerformClick()
+            Assert.False(IO.File.Exists(Path))
+            Assert.Equal(Defaults, InputValues(Frm))
         End Using
     End Sub
 

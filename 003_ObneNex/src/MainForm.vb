@@ -188,6 +188,7 @@ Public Class MainForm
 		Dim Gr As Graphics = CreateGraphics()
 		Dim BasicDpiX As Integer = 96
 		CtrlSc = Gr.DpiX / BasicDpiX
+		Gr.Dispose()
 	End Sub
 
 	''' <summary>
@@ -370,6 +371,7 @@ Public Class MainForm
 
 	Private Sub NewCalculation() Handles NyttToolStripMenuItem.Click
 		SaveIfUserWantsToSave()
+		If UserWantsToSave And Not CurrentDucumentIsSaved() Then Exit Sub		'	The save was cancelled or failed
 		ResetUserInput()
 		' This removes the not-saved mark that the reset just put into the title.
 		SetFormText()
@@ -377,6 +379,7 @@ Public Class MainForm
 
 	Private Sub OpenCalculation() Handles ÖppnaToolStripMenuItem.Click
 		SaveIfUserWantsToSave()
+		If UserWantsToSave And Not CurrentDucumentIsSaved() Then Exit Sub		'	The save was cancelled or failed
 		LoadASavedCalcualtion()
 	End Sub
 
@@ -419,6 +422,7 @@ Public Class MainForm
 		Gr.FillPath(Logo.FillBrushText, Logo.Text(0, 0, Scale:=0.6))
 
 		Gr.FillPath(Logo.FillBrushText, Logo.SSProdTM(10, 70, 1.0, 0.05))
+		Gr.Dispose()
 
 		PbLogo.Image = Bmp
 	End Sub
@@ -595,9 +599,10 @@ Public Class MainForm
 	End Function
 	''' <summary>
 	''' The question is asked only when there are unsaved changes, and the answer is kept in
-	''' UserWantsToSave.
+	''' UserWantsToSave; without the question it is No.
 	''' </summary>
 	Private Sub SaveIfUserWantsToSave()
+		UserWantsToSave = False
 		If Not CurrentDucumentIsSaved() And CurrentCalculationIsAltered Then
 			AskUserToSave()
 		End If

@@ -47,19 +47,20 @@ Public Class PrintShop
         End If
     End Sub
     Public Sub ShowPrintDialoge()
-        Dim PrintPreviewDialog As New PrintPreviewDialog
-        PrintText = ParentRef.GetStringForSaveFile
+        Using PrintPreviewDialog As New PrintPreviewDialog
+            PrintText = ParentRef.GetStringForSaveFile
 
-        DocumentToPrint.DocumentName = ParentRef.CalculationName
-        ' Replaces the document defaults with PageSettings on each call, so the A4 choice from
-        ' SetPaperSize applies to both preview and print.
-        DocumentToPrint.DefaultPageSettings = PageSettings
-        PrintPreviewDialog.Document = DocumentToPrint
+            DocumentToPrint.DocumentName = ParentRef.CalculationName
+            ' Replaces the document defaults with PageSettings on each call, so the A4 choice from
+            ' SetPaperSize applies to both preview and print.
+            DocumentToPrint.DefaultPageSettings = PageSettings
+            PrintPreviewDialog.Document = DocumentToPrint
 
-        If PrintPreviewDialog.ShowDialog = DialogResult.OK Then
-            'PrintOut!
-            DocumentToPrint.Print()
-        End If
+            If PrintPreviewDialog.ShowDialog = DialogResult.OK Then
+                'PrintOut!
+                DocumentToPrint.Print()
+            End If
+        End Using
 
     End Sub
     ''' <summary>

@@ -100,7 +100,7 @@ Public Class RockShoeCalculator
     ''' </summary>
     Friend Sub SetLoadExcentricity(Optional ByVal e As Double = 0.1)
         'Set load excentricity on dovel
-        Exc = 0.1
+        Exc = e
     End Sub
 
     Private Sub SetPipeGeometry()

@@ -17,8 +17,8 @@ Public Class SS_Logo
     Public FillBrushSymbol As SolidBrush
     Public FillBrushText As SolidBrush
     ''' <summary>
-    ''' Each property returns this same instance, not a copy, so whatever a caller does to the
-    ''' returned path also changes what later reads return.
+    ''' Kept in logo units: each property transforms and returns a copy, so every read starts from
+    ''' the same outline.
     ''' </summary>
     Private MyLogoSymbol As New GraphicsPath
     Private MyLogoText As New GraphicsPath
@@ -37,8 +37,9 @@ Public Class SS_Logo
     ''' </summary>
     Default Public ReadOnly Property Symbol(ByVal x0 As Integer, ByVal y0 As Integer, ByVal Scale As Double) As GraphicsPath
         Get
-            TransformLogoAndText(MyLogoSymbol, RefForTransformPath, x0, y0, Scale)
-            Return MyLogoSymbol
+            Dim Path As GraphicsPath = CType(MyLogoSymbol.Clone, GraphicsPath)
+            TransformLogoAndText(Path, RefForTransformPath, x0, y0, Scale)
+            Return Path
         End Get
     End Property
     ''' <summary>
@@ -47,8 +48,9 @@ Public Class SS_Logo
     ''' </summary>
     Public ReadOnly Property Text(ByVal x0 As Integer, ByVal y0 As Integer, ByVal Scale As Double) As GraphicsPath
         Get
-            TransformLogoAndText(MyLogoText, RefForTransformPath, x0, y0, Scale)
-            Return MyLogoText
+            Dim Path As GraphicsPath = CType(MyLogoText.Clone, GraphicsPath)
+            TransformLogoAndText(Path, RefForTransformPath, x0, y0, Scale)
+            Return Path
         End Get
     End Property
     ''' <summary>
@@ -58,8 +60,9 @@ Public Class SS_Logo
     ''' </summary>
     Public ReadOnly Property SSProdTM(ByVal x0 As Integer, ByVal y0 As Integer, ByVal Scale As Double, ByVal Shear As Single) As GraphicsPath
         Get
-            Transform(MySSProductText, x0, y0, Scale, Shear)
-            Return MySSProductText
+            Dim Path As GraphicsPath = CType(MySSProductText.Clone, GraphicsPath)
+            Transform(Path, x0, y0, Scale, Shear)
+            Return Path
         End Get
 
     End Property
@@ -419,12 +422,11 @@ Public Class SS_Logo
         'Transform image
         Dim myMatrixTransform As New Drawing2D.Matrix
 
-        ' With prepend order the shear is applied last, after the move to (x0, y0). Each point's x
-        ' therefore shifts by -ShearX times its final y. For example, with ShearX = 0.2 and y0 =
-        ' 100, the baseline moves 20 units left of x0.
-        myMatrixTransform.Shear(-ShearX, 0)
+        ' With prepend order the points are scaled first, then sheared and moved to (x0, y0) last:
+        ' (x, y) becomes (x·S + ShearX·y·S + x0, y0 - y·S). The baseline therefore starts at x0,
+        ' and a point's x shifts by ShearX times its height above the baseline.
         myMatrixTransform.Translate(x0, y0)
-        ' The points are scaled first, so (x, y) becomes (x·S + x0, y0 - y·S) before the shear.
+        myMatrixTransform.Shear(-ShearX, 0)
         myMatrixTransform.Scale(Scale, -Scale)
 
         Path.Transform(myMatrixTransform)
