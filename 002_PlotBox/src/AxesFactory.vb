@@ -283,9 +283,9 @@ Public Class AxesFactory
         OrderFactor = 10 ^ Order
         ' Rounds the leading digit of the raw step upward and scales it back by its power of ten.
         ' Example: data 0 to 24 with 10 target steps gives a raw step of 2.4, order 0 and factor
-        ' 1; 2.4 + 0.5 = 2.9 becomes 3, so the step is 3. A raw step of 0.024 gives order -2, and
-        ' 2.4 becomes 3 again, so the step is 0.03.
-        NiceValueStep = CInt(Math.Ceiling(CInt(RawValueStep / OrderFactor + 0.5))) * OrderFactor       ' The leading digit is rounded up and multiplied back by the order
+        ' 1; 2.4 becomes 3, so the step is 3, and a raw step of exactly 3 stays 3. A raw step of
+        ' 0.024 gives order -2, and 2.4 becomes 3 again, so the step is 0.03.
+        NiceValueStep = CInt(Math.Ceiling(RawValueStep / OrderFactor)) * OrderFactor       ' The leading digit is rounded up and multiplied back by the order
         Return NiceValueStep
     End Function
 

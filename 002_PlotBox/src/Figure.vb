@@ -85,7 +85,7 @@ Public Class Figure
             ClearGraphics()
 
         Catch Ex As Exception
-            ErrorHandler.ErrorMessageBox(Ex.InnerException)
+            ErrorHandler.ErrorMessageBox(Ex)
         End Try
 
     End Sub
@@ -390,8 +390,10 @@ Public Class Figure
                 If frm IsNot Nothing Then
                     ' Matches the bitmap resolution to the form's DPI; without a form the bitmap
                     ' keeps its default resolution.
-                    Dim DPIX As Single = CSng(frm.CreateGraphics.DpiX)
-                    Dim DPIY As Single = CSng(frm.CreateGraphics.DpiY)
+                    Dim FrmGraphics As Graphics = frm.CreateGraphics
+                    Dim DPIX As Single = CSng(FrmGraphics.DpiX)
+                    Dim DPIY As Single = CSng(FrmGraphics.DpiY)
+                    FrmGraphics.Dispose()
                     ObjectBitmap.SetResolution(DPIX, DPIY)
                 End If
 
@@ -409,7 +411,7 @@ Public Class Figure
             End If
 
         Catch Ex As Exception
-            ErrorHandler.ErrorMessageBox(Ex.InnerException)
+            ErrorHandler.ErrorMessageBox(Ex)
         End Try
 
     End Sub

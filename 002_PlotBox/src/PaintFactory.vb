@@ -318,6 +318,7 @@ Implements IDisposable
 
             G.FillRectangle(WriteMaskBrush, X, Y - tp.Height, tp.Width, tp.Height)
             G.DrawString(T, Font, FontBrush, X, Y, FontFormat)
+            WriteMaskBrush.Dispose()
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
         End Try
@@ -353,6 +354,7 @@ Implements IDisposable
                 ' Assigning Transform replaces whatever transform RefGraphics held before.
                 m.RotateAt(-T.Angle, T.P.GetPointF, Drawing2D.MatrixOrder.Append)
                 RefGraphics.Transform = m
+                m.Dispose()
             End If
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
@@ -427,6 +429,7 @@ Implements IDisposable
             Dim G As Graphics = Graphics.FromImage(RefFig.Image)
             Dim S As String = CStr(Math.Round(P.X, CoordValueDecimals)) & ";" & Math.Round(P.Y, CoordValueDecimals).ToString
             DrawTextAboveImage(G, S, P.X + 5, P.Y - TextOffset, F, B, SF, Color.Black)
+            G.Dispose()
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
         End Try
@@ -437,8 +440,11 @@ Implements IDisposable
     Private Sub DrawCrossHair(ByVal P As Point)
         Try
             Dim G As Graphics = Graphics.FromImage(RefFig.Image)
-            G.DrawLine(New Pen(Color.Black), P.X - 10, P.Y, P.X + 10, P.Y)
-            G.DrawLine(New Pen(Color.Black), P.X, P.Y - 10, P.X, P.Y + 10)
+            Dim CrossPen As New Pen(Color.Black)
+            G.DrawLine(CrossPen, P.X - 10, P.Y, P.X + 10, P.Y)
+            G.DrawLine(CrossPen, P.X, P.Y - 10, P.X, P.Y + 10)
+            CrossPen.Dispose()
+            G.Dispose()
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
         End Try
@@ -455,6 +461,7 @@ Implements IDisposable
             'Draw the Path...
             G.DrawPath(Pc.GPLinePen, Pc.GP)
             DrawTextAboveImage(G, Pc.Name, e.X + 5, e.Y + 15, F, Pc.GPTextBrush, SF, Color.White)
+            G.Dispose()
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
         End Try
@@ -467,6 +474,7 @@ Implements IDisposable
             'Draw the Path...
             G.DrawPath(T.GPLinePen, T.GP)
             DrawTextAboveImage(G, T.Name, e.X + 5, e.Y + 15, F, T.GPTextBrush, SF, Color.White)
+            G.Dispose()
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
         End Try
@@ -480,6 +488,7 @@ Implements IDisposable
             ' The label has two lines and starts further from the cursor than the single-line
             ' labels.
             DrawTextAboveImage(G, "Polygon: " & P.Name & vbNewLine & "    ID: " & P.MaterialID, e.X + 15, e.Y + 20, F, P.GPTextBrush, SF, Color.White)
+            G.Dispose()
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
         End Try

@@ -40,8 +40,11 @@ Public Class TickText
             ' Nothing set just above.
             Value = 0
 
-            ' Standard settings for the text to display the value.
+            ' Standard settings for the text to display the value. The base's font and format are
+            ' replaced, so they are disposed first.
+            Font.Dispose()
             Font = New Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Point)
+            FontFormat.Dispose()
             FontFormat = New StringFormat
             FontFormat.Alignment = StringAlignment.Center
             FontFormat.LineAlignment = StringAlignment.Near
