@@ -154,6 +154,17 @@ Public Class MainFormTests
             Assert.Equal(Saved, InputValues(Frm))
             Assert.Equal(Result, Frm.Tb_Res0.Text)
             Assert.EndsWith("'" & Path & "'", Frm.Text)
+
+            ' A file whose concrete class line comes before its fill line keeps its class too.
+            Dim Lines As List(Of String) = IO.File.ReadAllLines(Path).ToList
+            Dim ClassLine As String = Lines.Single(Function(L) L.StartsWith("Cb_ConcClass="))
+            Lines.Remove(ClassLine)
+            Lines.Insert(2, ClassLine)
+            IO.File.WriteAllLines(Path, Lines)
+            Frm.NyttToolStripMenuItem.PerformClick()
+            AnswerNextModal(Sub(F) AnswerFileDialog(F, Path))
+            Frm.ÖppnaToolStripMenuItem.PerformClick()
+            Assert.Equal(Saved, InputValues(Frm))
         End Using
     End Sub
 

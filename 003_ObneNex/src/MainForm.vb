@@ -643,6 +643,7 @@ Public Class MainForm
 
 		If SF.FileIsRead Then
 			Dim Str As String
+			MemoryConcClassSelectedIndexPrevious = 0				'	The file's own concrete class counts, not one remembered before
 			For Each Str In SF.ReadFileLinesStringList
 				LoadControlValueFromString(Str)
 			Next
@@ -1247,12 +1248,13 @@ Public Class MainForm
 	''' <summary>
 	''' The chosen class index is remembered when the fill is removed and restored when it is
 	''' chosen again. While unfilled, the box is set to index 0 and disabled, and
-	''' GetEcByCbString ignores it.
+	''' GetEcByCbString ignores it; another class shown there was applied from an opened file,
+	''' whose class line may come before its fill line, and is kept.
 	''' </summary>
 	Private Sub LogicToggleConcClassComboBoxEnabledTrueFalse()
 		If IsConcFilled Then
 			Cb_ConcClass.Enabled = True
-			Cb_ConcClass.SelectedIndex = MemoryConcClassSelectedIndexPrevious
+			If Cb_ConcClass.SelectedIndex = 0 Then Cb_ConcClass.SelectedIndex = MemoryConcClassSelectedIndexPrevious
 		Else
 			MemoryConcClassSelectedIndexPrevious = Cb_ConcClass.SelectedIndex
 			Cb_ConcClass.Enabled = False
