@@ -414,7 +414,8 @@ Public Class MainForm
 	End Sub
 
 	Private Sub PaintLogo()
-		Dim Bmp As System.Drawing.Bitmap = New Bitmap(PbLogo.Width, PbLogo.Height, CreateGraphics())
+		Dim FormGr As System.Drawing.Graphics = CreateGraphics()
+		Dim Bmp As System.Drawing.Bitmap = New Bitmap(PbLogo.Width, PbLogo.Height, FormGr)
 		Dim Gr As System.Drawing.Graphics = Graphics.FromImage(Bmp)
 		Gr.SmoothingMode = SmoothingMode.HighQuality
 		Dim Logo As New SS_Logo
@@ -423,6 +424,7 @@ Public Class MainForm
 
 		Gr.FillPath(Logo.FillBrushText, Logo.SSProdTM(10, 70, 1.0, 0.05))
 		Gr.Dispose()
+		FormGr.Dispose()
 
 		PbLogo.Image = Bmp
 	End Sub
