@@ -78,8 +78,8 @@ Public Class PropertyString
         End Set
     End Property
     ''' <summary>
-    ''' Each change replaces Font with a new instance, so a Font reference taken earlier keeps the
-    ''' old size.
+    ''' Each change disposes Font and replaces it with a new instance, so a Font reference taken
+    ''' earlier must not be kept.
     ''' </summary>
     Public Property FontHeight() As Integer
         Get
@@ -153,6 +153,7 @@ Public Class PropertyString
     ''' The height is in points, not pixels.
     ''' </summary>
     Private Sub SetFont()
+        If Font IsNot Nothing Then Font.Dispose()
         Font = New Font(LocalFontName, LocalFontHeight, FontStyle.Regular, GraphicsUnit.Point)
     End Sub
 #End Region

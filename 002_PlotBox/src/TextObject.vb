@@ -30,7 +30,8 @@ Public Class TextObject
             .P.Y = P.Y
             .Angle = Angle
             .Text = Text
-            .Font = Font
+            .Font.Dispose()
+            .Font = CType(Font.Clone, Font)
             .Mask = Mask
             .MaskAlfa = MaskAlfa
             .MaskColor = MaskColor
