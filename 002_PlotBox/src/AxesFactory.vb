@@ -44,7 +44,7 @@ Public Class AxesFactory
 
     Public Sub SetTransformation()
         Try
-            Call SetAxisLineLenght()
+            Call SetAxisLineLength()
             Call SetTransformScale()
             Call SetTranslation()
         Catch ex As Exception
@@ -52,7 +52,7 @@ Public Class AxesFactory
         End Try
     End Sub
 
-    Private Sub SetAxisLineLenght()
+    Private Sub SetAxisLineLength()
         Try
             With Me.RefFig
                 .xAxis.AxisLength = .Size.Width - .xPad.TOTAL
@@ -630,15 +630,15 @@ Public Class AxesFactory
         Try
             Dim COUNT As Integer = 0
             Dim S As Single = Me.RefFig.XYBounds.yMax
-            Dim Hajs As Integer
+            Dim YDirectionSign As Integer
             Dim Col As Color = Color.FromArgb(50, Me.RefFig.FigureForeColor.R, Me.RefFig.FigureForeColor.G, Me.RefFig.FigureForeColor.B)
             ' Both loops start at the bottom edge and walk upward. With the normal axis yS is
-            ' negative and Hajs = 1; inverted, yS is positive and Hajs = -1. Either way S
+            ' negative and YDirectionSign = 1; inverted, yS is positive and YDirectionSign = -1. Either way S
             ' decreases.
             If Me.RefFig.INVERSE_Y_AXIS Then
-                Hajs = -1
+                YDirectionSign = -1
             Else
-                Hajs = 1
+                YDirectionSign = 1
             End If
 
             'Major grid
@@ -656,7 +656,7 @@ Public Class AxesFactory
                     .PenColor = Col
                 End With
                 Me.RefFig.yAxis.Grid.MajorGridLines.Add(GridLine)
-                S = S + Hajs * Me.RefFig.yAxis.Grid.StepMajor * Me.RefFig.Trans.yS
+                S = S + YDirectionSign * Me.RefFig.yAxis.Grid.StepMajor * Me.RefFig.Trans.yS
                 COUNT = COUNT + 1
             End While
 
@@ -676,7 +676,7 @@ Public Class AxesFactory
                     .PenColor = Col
                 End With
                 Me.RefFig.yAxis.Grid.MinorGridLines.Add(GridLine)
-                S = S + Hajs * Me.RefFig.yAxis.Grid.StepMinor * Me.RefFig.Trans.yS
+                S = S + YDirectionSign * Me.RefFig.yAxis.Grid.StepMinor * Me.RefFig.Trans.yS
                 COUNT = COUNT + 1
             End While
 
@@ -787,11 +787,11 @@ Public Class AxesFactory
 
             Else    ' Both y axes 
 
-                Dim Hajs As Integer
+                Dim YDirectionSign As Integer
                 If Me.RefFig.INVERSE_Y_AXIS Then
-                    Hajs = -1
+                    YDirectionSign = -1
                 Else
-                    Hajs = 1
+                    YDirectionSign = 1
                 End If
                 ' y ticks start at StartPos, the bottom edge, and continue while still below or at
                 ' the top edge EndPos.
@@ -811,7 +811,7 @@ Public Class AxesFactory
                                 .AxisValue = Me.RefFig.Trans.FigYToAxisY(S)
                                 .PenColor = Me.RefFig.FigureForeColor
                             End With
-                            S = S + TickStep * TickStepScalor * Hajs
+                            S = S + TickStep * TickStepScalor * YDirectionSign
 
                         Case "RIGHT"
                             With TickLine
@@ -822,7 +822,7 @@ Public Class AxesFactory
                                 .AxisValue = Me.RefFig.Trans.FigYToAxisY(S)
                                 .PenColor = Me.RefFig.FigureForeColor
                             End With
-                            S = S + TickStep * TickStepScalor * Hajs
+                            S = S + TickStep * TickStepScalor * YDirectionSign
 
                         Case Else
                             ' ** For når av fel information ******************************************
@@ -896,11 +896,11 @@ Public Class AxesFactory
                     COUNT = COUNT + 1
                 End While
             Else
-                Dim Hajs As Integer
+                Dim YDirectionSign As Integer
                 If Me.RefFig.INVERSE_Y_AXIS Then
-                    Hajs = -1
+                    YDirectionSign = -1
                 Else
-                    Hajs = 1
+                    YDirectionSign = 1
                 End If
 
                 While S >= EndPos
@@ -918,7 +918,7 @@ Public Class AxesFactory
                                 .FontFormat.LineAlignment = StringAlignment.Center
                                 .FontColor = Me.RefFig.FigureForeColor
                             End With
-                            S = S + TickStep * TickStepScalor * Hajs
+                            S = S + TickStep * TickStepScalor * YDirectionSign
 
                         Case "RIGHT"
                             With TextLine
@@ -929,7 +929,7 @@ Public Class AxesFactory
                                 .FontFormat.LineAlignment = StringAlignment.Center
                                 .FontColor = Me.RefFig.FigureForeColor
                             End With
-                            S = S + TickStep * TickStepScalor * Hajs
+                            S = S + TickStep * TickStepScalor * YDirectionSign
 
                         Case Else
                             ' ** For när av fel information ******************************************

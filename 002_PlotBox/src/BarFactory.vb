@@ -42,14 +42,14 @@ Public Class BarFactory
     Public Sub PrepareBarObjects()
         Try
             '1 - Clear all the TransformedList objects inside:
-            ClearTraceInnerLists()
+            ClearBarInnerLists()
 
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
         End Try
     End Sub
 
-    Private Sub ClearTraceInnerLists()
+    Private Sub ClearBarInnerLists()
         RefFig.BarList.TransformedList.Clear()
     End Sub
 

@@ -26,7 +26,7 @@ Public Class Figure
     Public TraceFactory As TraceFactory
     Public PointCloudFactory As PointCloudFactory
     Public PolygonFactory As PolygonFactory
-    Public PaintFactory As Paintfactory
+    Public PaintFactory As PaintFactory
     Public TextObjectFactory As TextObjectFactory
     Public BarFactory As BarFactory
     Public xAxis As New Axis
@@ -63,7 +63,7 @@ Public Class Figure
     ''' ClearGraphics needs ObjectGraphics from CreateObjectBitmapAndGraphics.
     ''' </summary>
     Public Sub New(ByVal NewSize As Size, _
-                   Optional ByVal ExtrenalGraphicsReference As Graphics = Nothing, _
+                   Optional ByVal ExternalGraphicsReference As Graphics = Nothing, _
                    Optional ByVal frm As Form = Nothing)
 
         Try
@@ -77,7 +77,7 @@ Public Class Figure
             SetAxisPadding()
 
             'Create a bitmap and graphics
-            CreateObjectBitmapAndGraphics(ExtrenalGraphicsReference, frm)
+            CreateObjectBitmapAndGraphics(ExternalGraphicsReference, frm)
 
             'Create all class factories
             CreateFactories()
@@ -117,17 +117,17 @@ Public Class Figure
         SetMyBackGround()
     End Sub
     ''' <summary>
-    ''' ResetTracesOnly sets AXISBOUNDSHOLD True and ResesAxisMinMax sets it back to False, so
+    ''' ResetTracesOnly sets AXISBOUNDSHOLD True and ResetAxisMinMax sets it back to False, so
     ''' reversing these calls would leave the bounds held.
     ''' </summary>
     Public Sub ResetTracesAndAxis()
         ResetTracesOnly()
-        ResesAxisMinMax()
+        ResetAxisMinMax()
     End Sub
     Public Sub ResetPolygonsAndAxis()
         PolygonList.List.Clear()
         PolygonList.ResetMinMax()
-        ResesAxisMinMax()
+        ResetAxisMinMax()
     End Sub
     Public Sub ResetTextObjects()
         TextList.Clear()
@@ -135,7 +135,7 @@ Public Class Figure
     Public Sub ResetBarObjectsAndAxis()
         BarList.Clear()
         BarList.ResetMinMax()
-        ResesAxisMinMax()
+        ResetAxisMinMax()
     End Sub
 
     ''' <summary>
@@ -149,7 +149,7 @@ Public Class Figure
     End Sub
 
 
-    Private Sub ResesAxisMinMax()
+    Private Sub ResetAxisMinMax()
         AXISBOUNDSHOLD = False
         xAxis.ResetAxisLineMinMaxFlag = True
         yAxis.ResetAxisLineMinMaxFlag = True
@@ -379,11 +379,11 @@ Public Class Figure
     ''' With no external Graphics, draws into an own bitmap sized from Me.Width and Me.Height, so
     ''' Size must already be set. With one, no bitmap is created and ObjectBitmap stays Nothing.
     ''' </summary>
-    Private Sub CreateObjectBitmapAndGraphics(Optional ByVal ExtrenalGraphicsReference As Graphics = Nothing, _
+    Private Sub CreateObjectBitmapAndGraphics(Optional ByVal ExternalGraphicsReference As Graphics = Nothing, _
                                               Optional ByRef frm As Windows.Forms.Form = Nothing)
 
         Try
-            If ExtrenalGraphicsReference Is Nothing Then
+            If ExternalGraphicsReference Is Nothing Then
                 ' Create bitmap
                 ObjectBitmap = New Bitmap(Me.Width, Me.Height)
 
@@ -391,8 +391,8 @@ Public Class Figure
                     ' Matches the bitmap resolution to the form's DPI; without a form the bitmap
                     ' keeps its default resolution.
                     Dim FrmGraphics As Graphics = frm.CreateGraphics
-                    Dim DPIX As Single = CSng(FrmGraphics.DpiX)
-                    Dim DPIY As Single = CSng(FrmGraphics.DpiY)
+                    Dim DPIX As Single = FrmGraphics.DpiX
+                    Dim DPIY As Single = FrmGraphics.DpiY
                     FrmGraphics.Dispose()
                     ObjectBitmap.SetResolution(DPIX, DPIY)
                 End If
@@ -407,7 +407,7 @@ Public Class Figure
                 DRAWONPRINTPAGE = True
 
                 ' Create graphics from external grpahics
-                Call SetPrintPageGraphics(ExtrenalGraphicsReference)
+                Call SetPrintPageGraphics(ExternalGraphicsReference)
             End If
 
         Catch Ex As Exception
@@ -419,13 +419,13 @@ Public Class Figure
     ''' <summary>
     ''' Only swaps the drawing target; DRAWONPRINTPAGE is left as it is.
     ''' </summary>
-    Public Sub SetPrintPageGraphics(ByVal ExtrenalGraphicsReference As Graphics)
+    Public Sub SetPrintPageGraphics(ByVal ExternalGraphicsReference As Graphics)
         'Set print page graphics as external
-        ObjectGraphics = ExtrenalGraphicsReference
+        ObjectGraphics = ExternalGraphicsReference
     End Sub
     Private Sub CreateFactories()
         Try
-            PaintFactory = New Paintfactory(Me)
+            PaintFactory = New PaintFactory(Me)
             AxesFactory = New AxesFactory(Me)
             PointCloudFactory = New PointCloudFactory(Me)
             TraceFactory = New TraceFactory(Me)
@@ -501,12 +501,12 @@ Public Class Figure
     ''' Runs on MouseDoubleClick: a left double-click highlights the object under the pointer and,
     ''' for a trace or polygon, opens its data form.
     ''' </summary>
-    Private Sub Figure_SingleCLick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDoubleClick
+    Private Sub Figure_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDoubleClick
         Try
             If e.Button = MouseButtons.Right Then
                 'Do nothing
             ElseIf e.Button = MouseButtons.Left Then
-                FigureLeftSingleClickActions(e)
+                FigureLeftDoubleClickActions(e)
             End If
         Catch Ex As Exception
             ErrorHandler.ErrorMessageBox(Ex)
@@ -586,7 +586,7 @@ Public Class Figure
     ''' Priority is point cloud, then trace, then polygon; only one is handled. A point cloud opens
     ''' no data form.
     ''' </summary>
-    Private Sub FigureLeftSingleClickActions(ByVal e As MouseEventArgs)
+    Private Sub FigureLeftDoubleClickActions(ByVal e As MouseEventArgs)
         ' Draws the path of the visible object and opens its data form
         Try
             If ThereIsAVisiblePointCloud() = True Then

@@ -76,7 +76,7 @@ Public Class Lxyz
     ''' The line from P1 along this line's own direction, scaled to the length LengthMultiplyer.
     ''' For example, (1,1)-(4,5) with multiplier 10 gives (1,1)-(7,9).
     ''' </summary>
-    Public ReadOnly Property Item(Optional ByVal LengthMultiplyer As Single = 1) As Lxyz
+    Public ReadOnly Property DirectionAtP1(Optional ByVal LengthMultiplyer As Single = 1) As Lxyz
         Get
             Dim L As Lxyz = New Lxyz
             Dim a As Single = dx / Length * LengthMultiplyer

@@ -1,4 +1,4 @@
-Public Class Paintfactory
+Public Class PaintFactory
 Implements IDisposable
     Public RefGraphics As Graphics
     Public RefFig As Figure

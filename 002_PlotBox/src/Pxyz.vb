@@ -22,14 +22,14 @@ Public Class Pxyz
     End Function
     Public Sub ShowPxyz()
         Try
-            MsgBox(TostRing)
+            MsgBox(ToText)
         Catch ex As Exception
         End Try
     End Sub
     ''' <summary>
     ''' Example output for (1, 2, 3): "Pxyz:", a line break, then "1 ; 2 ; 3".
     ''' </summary>
-    Private Function TostRing() As String
+    Private Function ToText() As String
         Return "Pxyz:" & vbCrLf & X.ToString & " ; " & Y.ToString & " ; " & Z.ToString
     End Function
     ''' <summary>

@@ -19,7 +19,7 @@ Public Class PolygonOffset
             CopyPolyPointsToLObj(PolygonIn)
             AdjustLoadedPointsToEnableHandling(PolygonIn)
             'Create the Lout list
-            LoadFisrtOffsetPointToLout()
+            LoadFirstOffsetPointToLout()
             LoadIntermediateOffsetPointsToLout()
 
             'Shift each of the in lines to create a new line and add the intersectionpoint of the two new lines
@@ -65,15 +65,15 @@ Public Class PolygonOffset
             ErrorMessageBox(ex)
         End Try
     End Sub
-    Private Sub LoadFisrtOffsetPointToLout()
+    Private Sub LoadFirstOffsetPointToLout()
         Try
             'Create the first intersection point between the line from the last to the first point
             'and the line from the first to the second for of the Lobj.
             Dim L1 As Lxyz = CreateLine(Lobj(Lobj.Count - 2), Lobj(Lobj.Count - 1))
             Dim L2 As Lxyz = CreateLine(Lobj(0), Lobj(1))
-            Dim L1d As Lxyz = L1.Item(d)
+            Dim L1d As Lxyz = L1.DirectionAtP1(d)
             Dim L1Norm As Lxyz = L1.NormalAtP2(d)
-            Dim L2d As Lxyz = L2.Item(d)
+            Dim L2d As Lxyz = L2.DirectionAtP1(d)
             Dim L2Norm As Lxyz = L2.NormalAtP2(d)
             ' A zero-length edge adds no first point, so Lout then starts with the first
             ' intermediate point.
@@ -96,9 +96,9 @@ Public Class PolygonOffset
             For i As Integer = 0 To Lobj.Count - 3
                 Dim L1 As Lxyz = CreateLine(Lobj(i + 0), Lobj(i + 1))
                 Dim L2 As Lxyz = CreateLine(Lobj(i + 1), Lobj(i + 2))
-                Dim L1d As Lxyz = L1.Item(d)
+                Dim L1d As Lxyz = L1.DirectionAtP1(d)
                 Dim L1Norm As Lxyz = L1.NormalAtP2(d)
-                Dim L2d As Lxyz = L2.Item(d)
+                Dim L2d As Lxyz = L2.DirectionAtP1(d)
                 Dim L2Norm As Lxyz = L2.NormalAtP2(d)
                 If L1.Length = 0 Or L2.Length = 0 Then
                     Continue For
@@ -198,7 +198,7 @@ Public Class TraceLineOffset
             End If
             LoadLInToLobjForwardAndBackward()
             'Create the Lout list
-            LoadFisrtOffsetPointToLout()
+            LoadFirstOffsetPointToLout()
             LoadIntermediateOffsetPointsToLout()
             LoadLastOffsetPointToLout()
 
@@ -257,7 +257,7 @@ Public Class TraceLineOffset
         End Try
     End Sub
 
-    Private Sub LoadFisrtOffsetPointToLout()
+    Private Sub LoadFirstOffsetPointToLout()
         Try
             Dim L As New Lxyz
             Dim Lm As Lxyz, Ln As Lxyz, dx1 As Single, dy1 As Single, dx2 As Single, dy2 As Single
@@ -270,7 +270,7 @@ Public Class TraceLineOffset
                     Exit For
                 End If
             Next
-            Lm = L.Item(d)
+            Lm = L.DirectionAtP1(d)
             Ln = Lm.NormalAtP2(d)
             dx1 = Lm.P2.X - Lm.P1.X
             dy1 = Lm.P2.Y - Lm.P1.Y
@@ -289,9 +289,9 @@ Public Class TraceLineOffset
             For i As Integer = 0 To Lobj.Count - 3
                 Dim L1 As Lxyz = CreateLine(Lobj(i + 0), Lobj(i + 1))
                 Dim L2 As Lxyz = CreateLine(Lobj(i + 1), Lobj(i + 2))
-                Dim L1d As Lxyz = L1.Item(d)
+                Dim L1d As Lxyz = L1.DirectionAtP1(d)
                 Dim L1Norm As Lxyz = L1.NormalAtP2(d)
-                Dim L2d As Lxyz = L2.Item(d)
+                Dim L2d As Lxyz = L2.DirectionAtP1(d)
                 Dim L2Norm As Lxyz = L2.NormalAtP2(d)
                 If L1.Length = 0 Or L2.Length = 0 Then
                     Continue For
