@@ -11,7 +11,7 @@ Public Class BarListObject : Inherits List(Of BarObject)
     ''' </summary>
     Public Sub AddBar(ByVal NewBar As BarObject)
         Add(NewBar)
-        Me.UppdateMinMax(NewBar)
+        Me.UpdateMinMax(NewBar)
     End Sub
     Public Function LastItem() As BarObject
         ' Throws ArgumentOutOfRangeException on an empty list.
@@ -28,7 +28,7 @@ Public Class BarListObject : Inherits List(Of BarObject)
         yMin = Single.MaxValue
         yMax = Single.MinValue
     End Sub
-    Private Sub UppdateMinMax(ByVal NewBar As BarObject)
+    Private Sub UpdateMinMax(ByVal NewBar As BarObject)
         Try
 
             For Each p As PointF In NewBar.Bar

@@ -185,7 +185,7 @@ Public Class Geometric
     ''' Reads the flags set by MarkIfLineP1OutOfBounds and MarkIfLineP2OutOfBounds, so those must
     ''' run first.
     ''' </summary>
-    Private Function LineIsCompletelyOutOfBOunds(ByVal TL As TraceLine) As Boolean
+    Private Function LineIsCompletelyOutOfBounds(ByVal TL As TraceLine) As Boolean
         Try
             If TL.P1OutsideBounds And TL.P2OutsideBounds Then
                 Return True
@@ -281,7 +281,7 @@ Public Class Geometric
     ''' Same marking as MarkTracePointsOutOfBounds, with the same parallel indexing of
     ''' TransformedPoints and Points.
     ''' </summary>
-    Public Sub MarkCloudPointsPointsOutOfBounds(ByRef RefP As PointCloud, ByVal B As AxesBounds)
+    Public Sub MarkCloudPointsOutOfBounds(ByRef RefP As PointCloud, ByVal B As AxesBounds)
         Try
             For i As Integer = 0 To RefP.TransformedPoints.Count - 1
                 With RefP.TransformedPoints

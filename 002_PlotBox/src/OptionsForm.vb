@@ -629,7 +629,7 @@ Public Class OptionsForm
             LblColorBackText.AutoSize = True
 
             ' The swatch shows the pending copy of the colour, not the figure's own value.
-            DrawSelectadColorOnTab(LblColorBack, NewFigureBackColor, 85)
+            DrawSelectedColorOnTab(LblColorBack, NewFigureBackColor, 85)
             AddHandler LblColorBack.Click, AddressOf LblFigureBackColDiaClick
 
             Dim LblColorForeText As New Label
@@ -637,7 +637,7 @@ Public Class OptionsForm
             LblColorForeText.Text = "Förgrundsfärg i plot"
             LblColorForeText.AutoSize = True
 
-            DrawSelectadColorOnTab(LblColorFore, NewFigureForeColor, 115)
+            DrawSelectedColorOnTab(LblColorFore, NewFigureForeColor, 115)
             AddHandler LblColorFore.Click, AddressOf LblFigureForeColDiaClick
 
             Tab.Controls.Add(GrpBxCoord)
@@ -722,7 +722,7 @@ Public Class OptionsForm
     ''' Setting Text to Nothing leaves only the background colour visible, so the label acts as a
     ''' colour swatch.
     ''' </summary>
-    Private Sub DrawSelectadColorOnTab(ByRef Lbl As Label, ByVal C As Color, ByVal y As Integer)
+    Private Sub DrawSelectedColorOnTab(ByRef Lbl As Label, ByVal C As Color, ByVal y As Integer)
         Try
             Lbl.Location = New Point(120, y)
             Lbl.Size = New Size(150, 25)

@@ -83,8 +83,8 @@ Public Class PointCloud
         Try
             ' The order matters: removal reads the flags set by marking, and the out-of-bounds
             ' check must see the list after removal. TransformedPoints must already be filled.
-            Geometric.MarkCloudPointsPointsOutOfBounds(Me, B)
-            RemoveOutsideCloudPointsPoints()
+            Geometric.MarkCloudPointsOutOfBounds(Me, B)
+            RemoveOutsideCloudPoints()
             SetPointCloudOutOfBounds()
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
@@ -110,7 +110,7 @@ Public Class PointCloud
         End Try
     End Sub
 
-    Private Sub RemoveOutsideCloudPointsPoints()
+    Private Sub RemoveOutsideCloudPoints()
         Try
             With TransformedPoints
                 ' Walks backwards so that RemoveAt does not shift indices that have not been
@@ -185,7 +185,7 @@ Public Class PointCloud
         End Get
         Set(ByVal Value As Color)
             LocalPointCloudLineColor = Value
-            UpdateListPointCloudlLineColors()
+            UpdateListPointCloudLineColors()
         End Set
     End Property
     Public Property PointCloudLineDashStyle() As System.Drawing.Drawing2D.DashStyle
@@ -248,7 +248,7 @@ Public Class PointCloud
         End Try
     End Sub
 
-    Private Sub UpdateListPointCloudlLineColors()
+    Private Sub UpdateListPointCloudLineColors()
         Try
             For Each P In Points
                 P.PenColor = LocalPointCloudLineColor

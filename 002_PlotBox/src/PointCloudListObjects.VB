@@ -35,7 +35,7 @@ Public Class PointCloudListObject
 
     Public Sub AddPointCloudToList(ByVal NewPointCloud As PointCloud)
         Try
-            UppdateMinMax(NewPointCloud)
+            UpdateMinMax(NewPointCloud)
             List.Add(NewPointCloud)
         Catch ex As Exception
             ErrorHandler.ErrorMessageBox(ex)
@@ -47,7 +47,7 @@ Public Class PointCloudListObject
         ResetMinMaxAndColors()
     End Sub
 
-    Private Sub UppdateMinMax(ByVal NewPointCloud As PointCloud)
+    Private Sub UpdateMinMax(ByVal NewPointCloud As PointCloud)
         Try
             For Each P In NewPointCloud.Points
                 If P.X < xMin Then xMin = P.X

@@ -43,7 +43,7 @@ Public Class PolygonListObject
             ' Polygons with zero area or fewer than three points are skipped and leave the extents
             ' unchanged. A negative area passes.
             If PolyCheckIsOK(NewPolygon) Then
-                UppdateMinMax(NewPolygon)
+                UpdateMinMax(NewPolygon)
                 List.Add(NewPolygon)
             Else
                 MsgBox("Nått fel med polygonne som försöker laddas, hoppar över den")
@@ -64,7 +64,7 @@ Public Class PolygonListObject
     ''' Extents only grow. Removing polygons does not shrink them, so call ResetMinMax and re-add
     ''' the rest.
     ''' </summary>
-    Private Sub UppdateMinMax(ByVal NewPolygon As PbPolygon)
+    Private Sub UpdateMinMax(ByVal NewPolygon As PbPolygon)
         Try
 
 

@@ -12,7 +12,7 @@ Public Class TraceDataForm
     ''' <summary>
     '''   Contains the Nummber of decimals 
     ''' </summary>
-    Private NUm2StrPrecision As Integer = 3
+    Private Num2StrPrecision As Integer = 3
 
     ''' <summary> Contains a grid where pointdata is displayed </summary>
     Private PointGrid As New DataGridView
@@ -116,7 +116,7 @@ Public Class TraceDataForm
             For Each P In RefT.Points
                 ' Columns were added untyped, so they hold strings. For example, X = 1.23456 is
                 ' shown as "1.235" with three decimals, in the current culture's format.
-                PointTable.Rows.Add(P.Name, Round(P.X, NUm2StrPrecision), Round(P.Y, NUm2StrPrecision))
+                PointTable.Rows.Add(P.Name, Round(P.X, Num2StrPrecision), Round(P.Y, Num2StrPrecision))
             Next
 
             ' Add the table to the grid.

@@ -32,14 +32,14 @@ Public Class TraceListObject
         yMax = Single.MinValue
     End Sub
     ''' <summary>
-    ''' Unlike polygons, traces are not validated. UppdateMinMax catches its own errors, so the
+    ''' Unlike polygons, traces are not validated. UpdateMinMax catches its own errors, so the
     ''' trace is added even if widening the extents fails.
     ''' </summary>
     Public Sub AddTraceToList(ByVal NewTrace As Trace)
         Try
 
 
-            UppdateMinMax(NewTrace)
+            UpdateMinMax(NewTrace)
             List.Add(NewTrace)
         Catch ex As Exception
             ErrorMessageBox(ex)
@@ -56,7 +56,7 @@ Public Class TraceListObject
     ''' <summary>
     ''' Extents only grow. Removing a trace from List does not shrink them.
     ''' </summary>
-    Private Sub UppdateMinMax(ByVal NewTrace As Trace)
+    Private Sub UpdateMinMax(ByVal NewTrace As Trace)
         Try
 
 
