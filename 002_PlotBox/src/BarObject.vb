@@ -38,16 +38,14 @@ Public Class BarObject : Implements IDisposable
     Public ReadOnly Property EdgePen() As Pen
         Get
             ' Each read builds a new Pen, so the caller owns it and must dispose it.
-            Dim pen As New Pen(EdgeColor) With {.Width = CSng(EdgeWidth)}
-            Return pen
+            Return New Pen(EdgeColor) With {.Width = EdgeWidth}
         End Get
     End Property
 
     Public ReadOnly Property FaceBrush() As SolidBrush
         Get
             ' Each read builds a new brush that the caller must dispose.
-            Dim brush As New SolidBrush(FaceColor)
-            Return brush
+            Return New SolidBrush(FaceColor)
         End Get
     End Property
 

@@ -235,8 +235,8 @@ Public Class PbPolygon
             Dim pp(0 To offset.Lout.Count - 1) As PointF
             Dim i As Integer = 0
             For Each P In offset.Lout
-                pp(i).X = CSng(P.X)
-                pp(i).Y = CSng(P.Y)
+                pp(i).X = P.X
+                pp(i).Y = P.Y
                 i += 1
             Next
             GP.AddLines(pp)
@@ -270,7 +270,7 @@ Public Class PbPolygon
     ''' </summary>
     Public Property EdgePenWidth() As Integer
         Get
-            EdgePenWidth = CInt(EdgeWidth)
+            EdgePenWidth = EdgeWidth
         End Get
         Set(ByVal value As Integer)
             EdgeWidth = value

@@ -189,8 +189,7 @@ Public Class PolygonDataForm
     Public Function Num2Str(ByVal Num As Single) As String
         ' Rounds halves to even and formats with the current culture, e.g. 12.34567 gives "12.346"
         ' or "12,346".
-        Dim Str As String = Round(Num, TOL).ToString
-        Return Str
+        Return Round(Num, TOL).ToString
     End Function
 
 

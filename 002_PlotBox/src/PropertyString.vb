@@ -141,12 +141,10 @@ Public Class PropertyString
     Public ReadOnly Property MaskRectangle() As System.Drawing.RectangleF
         Get
             Dim TextSize As SizeF
-            TextSize = New SizeF
             Using bmp As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(bmp)
                 TextSize = g.MeasureString(Text, Font)
             End Using
-            Dim rect As New RectangleF With {.Size = TextSize}
-            MaskRectangle = rect
+            MaskRectangle = New RectangleF With {.Size = TextSize}
         End Get
     End Property
     ''' <summary>

@@ -13,7 +13,7 @@ Public Class Transformation
 #Region "Point"
     Public Function AxisXToFigX(ByVal AxisX As Single) As Single
         Try
-            AxisXToFigX = CType(AxisX * xS + xT, Single)
+            AxisXToFigX = AxisX * xS + xT
         Catch ex As Exception
             ErrorMessageBox(ex)
             ' On failure the input is returned unconverted, so the caller gets an axis value where
@@ -25,7 +25,7 @@ Public Class Transformation
         Try
             ' Single division does not throw. xS = 0 yields Infinity, or NaN when FigX equals xT,
             ' so the fallback below is not reached in that case.
-            FigXToAxisX = CType((FigX - xT) / xS, Single)
+            FigXToAxisX = (FigX - xT) / xS
         Catch ex As Exception
             ErrorMessageBox(ex)
             FigXToAxisX = FigX
@@ -33,7 +33,7 @@ Public Class Transformation
     End Function
     Public Function AxisYToFigY(ByVal AxisY As Single) As Single
         Try
-            AxisYToFigY = CType(AxisY * yS + yT, Single)
+            AxisYToFigY = AxisY * yS + yT
         Catch ex As Exception
             ErrorMessageBox(ex)
             AxisYToFigY = AxisY
@@ -42,7 +42,7 @@ Public Class Transformation
     Public Function FigYToAxisY(ByVal FigY As Single) As Single
         Try
             ' As with X, yS = 0 yields Infinity or NaN instead of an exception.
-            FigYToAxisY = CType((FigY - yT) / yS, Single)
+            FigYToAxisY = (FigY - yT) / yS
         Catch ex As Exception
             ErrorMessageBox(ex)
             FigYToAxisY = FigY
