@@ -59,8 +59,7 @@ Public Class CalcLimState
     End Sub
 
     Private Sub SetSectionCapacity()
-        Dim aResult As SectionResult = SectionResult
-        With aResult
+        With SectionResult
             .Clear()
             .NR = GetNr()
             .MR = GetMr()
@@ -73,37 +72,37 @@ Public Class CalcLimState
     ''' </summary>
     Private Sub BucklingCurveIteration()
         BucklingResult.Clear()
-        Dim ltmpy0 As Double = 0.0   'Initial value
+        Dim y0 As Double = 0.0   'Initial value
         Dim Counter As Integer
-        While ltmpy0 <= (GetYb() * 10) And Counter < 10000
+        While y0 <= (GetYb() * 10) And Counter < 10000
             Dim aPnt As New BucklingPoint
-            aPnt.y0 = ltmpy0
-            aPnt.QuoteYbdY0 = GetQuoteYbdY0(ltmpy0)
-            aPnt.Alfa = GetAlfa(ltmpy0)
-            aPnt.FiOfAlfa = GetFiOfAlfa(ltmpy0)
-            aPnt.Pk = GetPk(ltmpy0)
-            aPnt.M = GetM(ltmpy0)
+            aPnt.y0 = y0
+            aPnt.QuoteYbdY0 = GetQuoteYbdY0(y0)
+            aPnt.Alfa = GetAlfa(y0)
+            aPnt.FiOfAlfa = GetFiOfAlfa(y0)
+            aPnt.Pk = GetPk(y0)
+            aPnt.M = GetM(y0)
 
             BucklingResult.AddAndUpdateMax(aPnt)
             'Adding 1/50 of Deflection At bending point
             'Then 1/20 of deflection at the bending point
             'up to ten times the deflection at the bending point
-            IncreaseY0(ltmpy0)
+            IncreaseY0(y0)
 
 
             ' SLS ends the curve at the plastic limit: once a step passes yb, one point at exactly
             ' yb is added and the iteration stops.
-            If (ltmpy0 > GetYb()) And CalcIsForSLS() Then
+            If (y0 > GetYb()) And CalcIsForSLS() Then
                 'Take one more step where y0 = yb
                 'Then break down of buckling calculation is complete
-                ltmpy0 = GetYb()
+                y0 = GetYb()
                 Dim aPntLast As New BucklingPoint
-                aPntLast.y0 = ltmpy0
-                aPntLast.QuoteYbdY0 = GetQuoteYbdY0(ltmpy0)
-                aPntLast.Alfa = GetAlfa(ltmpy0)
-                aPntLast.FiOfAlfa = GetFiOfAlfa(ltmpy0)
-                aPntLast.Pk = GetPk(ltmpy0)
-                aPntLast.M = GetM(ltmpy0)
+                aPntLast.y0 = y0
+                aPntLast.QuoteYbdY0 = GetQuoteYbdY0(y0)
+                aPntLast.Alfa = GetAlfa(y0)
+                aPntLast.FiOfAlfa = GetFiOfAlfa(y0)
+                aPntLast.Pk = GetPk(y0)
+                aPntLast.M = GetM(y0)
                 BucklingResult.AddAndUpdateMax(aPntLast)
                 Exit Sub
             End If
@@ -223,11 +222,11 @@ Public Class CalcLimState
     ''' returns 0.
     ''' </summary>
     Friend Function GetAlfa(ByVal y0 As Double) As Double
-        Dim Temp1 As Double = GetYb() / y0
-        If Temp1 > 1 Then
+        Dim SinAlfa As Double = GetYb() / y0
+        If SinAlfa > 1 Then
             Return 0
         Else
-            Return Math.Asin(Temp1)
+            Return Math.Asin(SinAlfa)
         End If
     End Function
     ''' <summary>
@@ -235,13 +234,11 @@ Public Class CalcLimState
     ''' 2*yb gives alfa = pi/6 and a value of 0.827.
     ''' </summary>
     Friend Function GetFiOfAlfa(ByVal y0 As Double) As Double
-        Dim Temppi As Double = Math.PI
         Dim TmpAlfaAtPnt As Double = GetAlfa(y0)
-        Dim Temp3 As Double = GetYb()
-        If y0 <= Temp3 Then
+        If y0 <= GetYb() Then
             Return 1
         Else
-            Return (2 / Temppi) * (TmpAlfaAtPnt + 1.5 * Math.Sin(2 * TmpAlfaAtPnt) - (Temppi - 2 * TmpAlfaAtPnt) * Math.Sin(TmpAlfaAtPnt) ^ 2)
+            Return (2 / Math.PI) * (TmpAlfaAtPnt + 1.5 * Math.Sin(2 * TmpAlfaAtPnt) - (Math.PI - 2 * TmpAlfaAtPnt) * Math.Sin(TmpAlfaAtPnt) ^ 2)
         End If
     End Function
     ''' <summary>
@@ -263,11 +260,11 @@ Public Class CalcLimState
         Return GetPk(y0) * (GetDelta0() + y0) / 2
     End Function
     Private Sub IncreaseY0(ByRef y0 As Double)
-        Dim Temp1 As Double = GetYb()
-        If y0 <= Temp1 Then
-            y0 = y0 + Temp1 / 50
+        Dim Yb As Double = GetYb()
+        If y0 <= Yb Then
+            y0 = y0 + Yb / 50
         Else
-            y0 = y0 + Temp1 / 20
+            y0 = y0 + Yb / 20
         End If
     End Sub
     Private Sub CountUp(ByRef Counter As Integer, ByVal CounterStep As Integer)
@@ -277,7 +274,7 @@ Public Class CalcLimState
     ''' Keeps about four significant digits: 5.12345 gives 5.123 and 250.123 gives 250.1. From 1000
     ''' up it rounds to whole numbers.
     ''' </summary>
-    Private Function Rnd(ByVal Val As Double) As Double
+    Private Function RoundToFourDigits(ByVal Val As Double) As Double
         Dim d1 As Double = Math.Abs(Val)
         Dim Dig As Integer = 0
         For i2 As Integer = 6 To 0 Step -1
@@ -310,12 +307,12 @@ Public Class CalcLimState
             For Each aPnt As BucklingPoint In BucklingResult
                 .Rows.Add(
                     TmpCounter,
-                    Rnd((aPnt.Pk / 1000)),
-                    Rnd((aPnt.M / 1000)),
-                    Rnd((aPnt.y0 * 1000)),
-                    Rnd((aPnt.QuoteYbdY0)),
-                    Rnd((aPnt.Alfa)),
-                    Rnd((aPnt.FiOfAlfa)))
+                    RoundToFourDigits((aPnt.Pk / 1000)),
+                    RoundToFourDigits((aPnt.M / 1000)),
+                    RoundToFourDigits((aPnt.y0 * 1000)),
+                    RoundToFourDigits((aPnt.QuoteYbdY0)),
+                    RoundToFourDigits((aPnt.Alfa)),
+                    RoundToFourDigits((aPnt.FiOfAlfa)))
 
                 TmpCounter += 1
             Next
@@ -335,8 +332,8 @@ Public Class CalcLimState
             .Rows.Add(hstringlist)
             For Each aPnt As SectionPoint In SectionResult
                 .Rows.Add(
-                    Rnd((aPnt.M) / 1000),
-                    Rnd((aPnt.N) / 1000))
+                    RoundToFourDigits((aPnt.M) / 1000),
+                    RoundToFourDigits((aPnt.N) / 1000))
             Next
 
         End With
@@ -449,12 +446,10 @@ Public Class CalcLimState
 
         If (ua >= 0.0) And (ua <= 1.0) And
         (ub >= 0.0) And (ub <= 1.0) Then
-            Dim d As New PointF(
+            Return New PointF(
                 CSng(X1 + ub * dx1), CSng(Y1 + ub * dy1))
-            Return d
         Else
-            Dim d As New PointF
-            Return d
+            Return New PointF
         End If
     End Function
 End Class

@@ -43,7 +43,6 @@ Public Class RockShoe
         _TFlange = TFlange
         _DGroove = DGroove
         _HHole = HHole
-        _DDovel = DDovel
         _FyDovel = FyDovel
         _FuDovel = FuDovel
     End Sub
