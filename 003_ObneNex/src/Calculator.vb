@@ -9,7 +9,7 @@ Public Class Calculator
     Friend T0 As Double             'Thickness pile initial
     Friend CorrOut As Double        'Corr. to outside
     Friend CorrIn As Double         'Corr. to inside
-    Friend StraighnessCheck As Boolean '0=don't guar straightness, 1=Straightness is guaranteed
+    Friend StraightnessCheck As Boolean '0=don't guar straightness, 1=Straightness is guaranteed
     Friend Def0LkElementDenom As Double
     Friend Def0LkSpliceDenom As Double
     Friend NumSplices As Integer
@@ -50,7 +50,7 @@ Public Class Calculator
         SetSectionClass()
 
         'Limit state class settings for ULS and SLS
-        SetPaprametersForULSAnsSLS()
+        SetParametersForULSAndSLS()
 
         'Limit state classes structure capacity calculations
         ULS.Calculate()
@@ -86,7 +86,7 @@ Public Class Calculator
     ''' SLS gets unfactored values, EtaWpl 1 and PartSLS 1. ULS gets values divided by the partial
     ''' coefficients, EtaWpl by section class and the input PartSLS.
     ''' </summary>
-    Private Sub SetPaprametersForULSAnsSLS()
+    Private Sub SetParametersForULSAndSLS()
         With SLS
             .A_s = GetAs()
             .Dy = GetDy()
@@ -170,10 +170,9 @@ Public Class Calculator
     ''' </summary>
     Sub CalculateGeoMaxCapacity()
         GeoMaxCapResult.Clear()
-        Dim dmytxtObj As New IndataVariableObject
         Dim aPnt As New GeoMaxCapPoint
         aPnt.NGeoMax = GetNGeoMax()
-        aPnt.TCGeoValue = dmytxtObj.Val
+        aPnt.TCGeoValue = 0
         GeoMaxCapResult.Add(aPnt)
     End Sub
     Friend Function GetAs() As Double
@@ -252,7 +251,7 @@ Public Class Calculator
     ''' </summary>
     Friend Function GetGammaDeflection() As Integer
         Dim Ret As Integer
-        If StraighnessCheck Then 'i.e. 1
+        If StraightnessCheck Then 'i.e. 1
             Ret = 1
         Else
             Ret = 2

@@ -27,7 +27,7 @@ Public Class Levels
     ''' Matches on the level number text only, e.g. "2" gives factor 0.4. No match returns level 1
     ''' with factor 1, not the stored 0.33.
     ''' </summary>
-    Public Function GetSteelByString(ByVal Str As String) As Level
+    Public Function GetLevelByString(ByVal Str As String) As Level
         For Each ThisLevel As Level In Me
             If ThisLevel.ToString = Str Then
                 Return ThisLevel

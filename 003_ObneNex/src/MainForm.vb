@@ -11,7 +11,7 @@ Public Class MainForm
 	Public FigureResult As Figure		'	PAIPE Figure PlotBox
 	Public Calc As Calculator
 	Public RockShoeCalc As RockShoeCalculator
-	Private AbuoutForm As AboutForm
+	Private AboutForm As AboutForm
 	''' <summary>
 	''' A field initializer runs before InitializeComponent, so PrintShop receives the form
 	''' before any of its controls exist.
@@ -92,32 +92,32 @@ Public Class MainForm
 	Public InfoProjectName As String = ""																	'	PAIPE	InfoProjectName
 	Public InfoEngineerNamePresentation As String = "Konstruktör: " 										'	NMEU	InfoEngineerNamePresentation
 	Public InfoEngineerName As String = "" 																	'	PAIPE	InfoEngineerName
-	Public InfoCalcualtionDatePresentation As String = "Datum: "											'	PAIPE	InfoCalcualtionDatePresentation
-	Public InfoCalcualtionDate As String = "" 																'	PAIPE	InfoCalcualtionDate
-	Public InfoCalcualtionFilePresentation As String = "Beräkningsfil: " 									'	PAIPE	InfoCalcualtionFilePresentation
+	Public InfoCalculationDatePresentation As String = "Datum: "											'	PAIPE	InfoCalculationDatePresentation
+	Public InfoCalculationDate As String = "" 																'	PAIPE	InfoCalculationDate
+	Public InfoCalculationFilePresentation As String = "Beräkningsfil: " 									'	PAIPE	InfoCalculationFilePresentation
 	Public InfoPages As String = "Sida 1 av 1"											'	PAIPE	InfoPages
 #End Region 	' Of Includings
 
 #Region "CUSTOMIZED VARIABLES"
 	Private ManualFileName As String = "Manual.pdf" 									'	NMEU
-	Private ManualFIleOpenErrorMsg As String = "Fel uppkom när hjälpfil skulle öppnas" 	'	NMEU
+	Private ManualFileOpenErrorMsg As String = "Fel uppkom när hjälpfil skulle öppnas" 	'	NMEU
 #End Region
 
 #Region "Manual Fonts To Be Customized"
 	Public InfoFont As Font, InfoFontStyle As FontStyle
-	Private InfoFontFamlilyName As String = "Garamond"
+	Private InfoFontFamilyName As String = "Garamond"
 	Private InfoFontSize As Integer = 9
 
 	Public PageFont As Font, PageFontStyle As FontStyle
-	Private PageFontFamlilyName As String = "Garamond"
+	Private PageFontFamilyName As String = "Garamond"
 	Private PageFontSize As Integer = 9
 
 	Public PageFatFont As Font, PageFatFontStyle As FontStyle
-	Private PageFatFontFamlilyName As String = "Garamond"
+	Private PageFatFontFamilyName As String = "Garamond"
 	Private PageFatFontSize As Integer = 9
 
 	Public PageHeadFont As Font, PageHeadFontStyle As FontStyle
-	Private PageHeadFontFamlilyName As String = "Garamond"
+	Private PageHeadFontFamilyName As String = "Garamond"
 	Private PageHeadFontSize As Integer = 11
 
 #End Region
@@ -347,7 +347,7 @@ Public Class MainForm
 		Nud_RedEI.Value = 0.9
 		Nud_RedFy.Value = 0.9
 
-		Tb_Date.Text = InfoCalcualtionDate
+		Tb_Date.Text = InfoCalculationDate
 		Tb_Engineer.Text = InfoEngineerName
 		Tb_ProjName.Text = InfoProjectName
 
@@ -355,23 +355,23 @@ Public Class MainForm
 
 	Private Sub SetFonts()
 		InfoFontStyle = FontStyle.Regular
-		InfoFont = New Font(familyName:=InfoFontFamlilyName, emSize:=InfoFontSize, style:=InfoFontStyle)
+		InfoFont = New Font(familyName:=InfoFontFamilyName, emSize:=InfoFontSize, style:=InfoFontStyle)
 
 		PageFontStyle = FontStyle.Regular
-		PageFont = New Font(familyName:=PageFontFamlilyName, emSize:=PageFontSize, style:=PageFontStyle)
+		PageFont = New Font(familyName:=PageFontFamilyName, emSize:=PageFontSize, style:=PageFontStyle)
 
 		PageFatFontStyle = FontStyle.Bold
-		PageFatFont = New Font(familyName:=PageFatFontFamlilyName, emSize:=PageFatFontSize, style:=PageFatFontStyle)
+		PageFatFont = New Font(familyName:=PageFatFontFamilyName, emSize:=PageFatFontSize, style:=PageFatFontStyle)
 
 		PageHeadFontStyle = FontStyle.Bold
-		PageHeadFont = New Font(familyName:=PageHeadFontFamlilyName, emSize:=PageHeadFontSize, style:=PageHeadFontStyle)
+		PageHeadFont = New Font(familyName:=PageHeadFontFamilyName, emSize:=PageHeadFontSize, style:=PageHeadFontStyle)
 	End Sub
 
 #Region "Save And Open Methods"
 
 	Private Sub NewCalculation() Handles NyttToolStripMenuItem.Click
 		SaveIfUserWantsToSave()
-		If UserWantsToSave And Not CurrentDucumentIsSaved() Then Exit Sub		'	The save was cancelled or failed
+		If UserWantsToSave And Not CurrentDocumentIsSaved() Then Exit Sub		'	The save was cancelled or failed
 		ResetUserInput()
 		' This removes the not-saved mark that the reset just put into the title.
 		SetFormText()
@@ -379,24 +379,24 @@ Public Class MainForm
 
 	Private Sub OpenCalculation() Handles ÖppnaToolStripMenuItem.Click
 		SaveIfUserWantsToSave()
-		If UserWantsToSave And Not CurrentDucumentIsSaved() Then Exit Sub		'	The save was cancelled or failed
-		LoadASavedCalcualtion()
+		If UserWantsToSave And Not CurrentDocumentIsSaved() Then Exit Sub		'	The save was cancelled or failed
+		LoadASavedCalculation()
 	End Sub
 
 	''' <summary>
 	''' A calculation tied to a file is written back to that path; otherwise the Save As dialog
 	''' is shown.
 	''' </summary>
-	Private Sub SaveCalcualtion() Handles SparaToolStripMenuItem.Click
+	Private Sub SaveCalculation() Handles SparaToolStripMenuItem.Click
 		If CurrentCalcIsConnectedToAFile Then
-			SaveCurrentCalcualtion()
+			SaveCurrentCalculation()
 		Else
-			SaveAsCurrentCalcualtion()
+			SaveAsCurrentCalculation()
 		End If
 	End Sub
 
-	Private Sub SaveAsCalcualtion() Handles SparaSomToolStripMenuItem.Click
-		SaveAsCurrentCalcualtion()
+	Private Sub SaveAsCalculation() Handles SparaSomToolStripMenuItem.Click
+		SaveAsCurrentCalculation()
 	End Sub
 #End Region
 
@@ -409,7 +409,7 @@ Public Class MainForm
 		Try
 			Process.Start(Application.StartupPath & FileSearchPathDirectorySeparator & ManualFileName)
 		Catch ex As Exception
-			MsgBox(ManualFIleOpenErrorMsg & vbCrLf & Application.StartupPath & FileSearchPathDirectorySeparator & ManualFileName)
+			MsgBox(ManualFileOpenErrorMsg & vbCrLf & Application.StartupPath & FileSearchPathDirectorySeparator & ManualFileName)
 		End Try
 	End Sub
 
@@ -433,8 +433,8 @@ Public Class MainForm
 
 #Region "Save and Open Statement"
 	Private Sub OmToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OmToolStripMenuItem.Click
-		AbuoutForm = New AboutForm
-		With AbuoutForm.RichTextBox1
+		AboutForm = New AboutForm
+		With AboutForm.RichTextBox1
 			.Text &= ApplicationName & " " & VersionString & vbCrLf
 			.Text &= My.Resources.About & vbCrLf & vbCrLf
 			.Text &= "Kontaktuppgifter" & vbCrLf
@@ -442,7 +442,7 @@ Public Class MainForm
 			.Text &= TelephoneNumber & vbCrLf
 			.Text &= HomePage
 		End With
-		AbuoutForm.Show()
+		AboutForm.Show()
 	End Sub
 
 	Private Sub BtnCalc_Click(sender As Object, e As EventArgs)
@@ -471,7 +471,7 @@ Public Class MainForm
 	Private Sub CalculateRockShoe()
 		With RockShoeCalc
 			.SetLoadExcentricity(0.1)
-			.SetSafetyCoeffcients(1.0)
+			.SetSafetyCoefficients(1.0)
 			.CalcRd()
 		End With
 	End Sub
@@ -515,7 +515,7 @@ Public Class MainForm
 			.Ec = GetEcByCbString()
 			.EcGm = 1.2
 			.FiEff = 1.6
-			.ConcFilled = InterprateYesNoStringToBoolean(Cb_ConcFill.Text)
+			.ConcFilled = InterpretYesNoStringToBoolean(Cb_ConcFill.Text)
 
 			.MyEI = Nud_RedEI.Value
 
@@ -526,7 +526,7 @@ Public Class MainForm
 			.Def0LkSpliceDenom = 300.0
 			.Def0LkEquStressFactor = 0.0013
 			.NumSplices = Nud_Splices.Value
-			.StraighnessCheck = InterprateYesNoStringToBoolean(Cb_StaightnessCheck.Text)
+			.StraightnessCheck = InterpretYesNoStringToBoolean(Cb_StaightnessCheck.Text)
 
 			.PartSLS = Nud_PartSLS.Value / 100
 			.VerLevelFactor = GetVerificationLevelValue(Cb_VerifyingLevel.Text)
@@ -575,7 +575,7 @@ Public Class MainForm
 				Return 0.33
 		End Select
 	End Function
-	Private Function InterprateYesNoStringToBoolean(ByVal Str As String) As Boolean
+	Private Function InterpretYesNoStringToBoolean(ByVal Str As String) As Boolean
 		If Str = "Ja" Then
 			Return True
 		ElseIf Str = "Nej" Then
@@ -605,15 +605,15 @@ Public Class MainForm
 	''' </summary>
 	Private Sub SaveIfUserWantsToSave()
 		UserWantsToSave = False
-		If Not CurrentDucumentIsSaved() And CurrentCalculationIsAltered Then
+		If Not CurrentDocumentIsSaved() And CurrentCalculationIsAltered Then
 			AskUserToSave()
 		End If
 
 		If UserWantsToSave Then
-			SaveCalcualtion()
+			SaveCalculation()
 		End If
 	End Sub
-	Private Function CurrentDucumentIsSaved() As Boolean
+	Private Function CurrentDocumentIsSaved() As Boolean
 		Return CurrentCalcIsSaved
 	End Function
 	Private Sub AskUserToSave()
@@ -638,7 +638,7 @@ Public Class MainForm
 		CurrentCalcPathAndFile = NewFileName
 		CurrentCalculationIsAltered = False
 	End Sub
-	Private Sub LoadASavedCalcualtion()
+	Private Sub LoadASavedCalculation()
 		Dim SF As FileInterface.TextFile.TextFile = New FileInterface.TextFile.TextFile
 		SF.SetOpenFileparameters(SaveOpenFilter, SaveOpenFilterIndex, SaveOpenRestoreDirectory)
 		SF.SelectAndReadTextFile()
@@ -706,7 +706,7 @@ Public Class MainForm
 			Return False
 		End If
 	End Function
-	Private Sub SaveCurrentCalcualtion()
+	Private Sub SaveCurrentCalculation()
 		Dim SF As FileInterface.TextFile.TextFile = New FileInterface.TextFile.TextFile
 		SF.SetSaveFileparameters(SaveOpenFilter, SaveOpenFilterIndex, SaveOpenRestoreDirectory)
 		SF.WriteTextFile(GetStringForSaveFile, CurrentCalcPathAndFile)
@@ -715,7 +715,7 @@ Public Class MainForm
 			RaiseEvent FileWasSaved(CurrentCalcPathAndFile)
 		End If
 	End Sub
-	Private Sub SaveAsCurrentCalcualtion()
+	Private Sub SaveAsCurrentCalculation()
 		Dim SF As FileInterface.TextFile.TextFile = New FileInterface.TextFile.TextFile
 		SF.SetSaveFileparameters(SaveOpenFilter, SaveOpenFilterIndex, SaveOpenRestoreDirectory)
 		SF.SelectAndWriteTextFile(GetStringForSaveFile)
@@ -804,7 +804,7 @@ Public Class MainForm
 		If Value.ToString = ResultStr Then
 			Return Value
 		Else
-			SwithDecimalSymbol(ResultStr)
+			SwitchDecimalSymbol(ResultStr)
 			Value = CType(ResultStr, Double)
 			If Value.ToString = ResultStr Then
 				Return Value
@@ -812,7 +812,7 @@ Public Class MainForm
 				MsgBox("Fel vid konvertering av data från text till siffervärde!" & vbCrLf &
 						"Text =" & vbTab & vbTab & ResultStr & vbCrLf &
 						"Siffervärde =" & vbTab & Value.ToString)
-				Return CType(0, Double)
+				Return 0
 			End If
 		End If
 	End Function
@@ -821,7 +821,7 @@ Public Class MainForm
 	''' returned unchanged, so the second check in GetValueOfString fails the same way as the
 	''' first.
 	''' </summary>
-	Private Sub SwithDecimalSymbol(ByRef Str As String)
+	Private Sub SwitchDecimalSymbol(ByRef Str As String)
 		Dim ResultStr As String = Nothing
 		If Str.Contains(".") Then
 			ResultStr = Str.Replace(".", ",")
@@ -869,7 +869,7 @@ Public Class MainForm
 	End Sub
 #End Region
 
-	Private Sub PrintCalcualtion() Handles SkrivUtToolStripMenuItem.Click
+	Private Sub PrintCalculation() Handles SkrivUtToolStripMenuItem.Click
 		PrintShop.ShowPrintDialoge()		'NMEU
 	End Sub
 
@@ -961,7 +961,7 @@ Public Class MainForm
 				Return Results.IndexOf(Res)
 			End If
 		Next
-		Return CType(0, Integer)
+		Return 0
 	End Function
 	Private Sub UpdateResultTextBoxes(ByRef TB As TextBox, ByVal CalcStateObj As CalcLimState)
 		If Not CalcStateObj Is Nothing Then
@@ -1027,7 +1027,7 @@ Public Class MainForm
 	Private Sub LoadPlotFigure()
 		ResetFigureObjects()
 		LoadTracesToPlot()
-		SetBiggestSTRResultVarable()
+		SetBiggestSTRResultVariable()
 		LoadTextObjectsToPlot()
 	End Sub
 	Private Sub ResetFigureObjects()
@@ -1071,7 +1071,7 @@ Public Class MainForm
 	''' alignment and which gets Near, so the two labels are drawn on opposite sides of their
 	''' points.
 	''' </summary>
-	Private Sub SetBiggestSTRResultVarable()
+	Private Sub SetBiggestSTRResultVariable()
 		If Calc.ULS.NRes > Calc.SLS.NRes Then
 			BiggerOfSTR_SLSAndULS_Result = Calc.ULS.NameString
 		Else

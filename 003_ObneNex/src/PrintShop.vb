@@ -192,11 +192,11 @@ Public Class PrintShop
             Project = .InfoProjectNamePresentation & .Tb_ProjName.Text
             Engineer = .InfoEngineerNamePresentation & .Tb_Engineer.Text
             If .Tb_Date.Text <> "" Then
-                Date_ = .InfoCalcualtionDatePresentation & .Tb_Date.Text
+                Date_ = .InfoCalculationDatePresentation & .Tb_Date.Text
             Else
                 Date_ = Date.Today
             End If
-            File = .InfoCalcualtionFilePresentation & .CalculationName
+            File = .InfoCalculationFilePresentation & .CalculationName
             Pages = .InfoPages
             fnt = .InfoFont
         End With
@@ -263,11 +263,9 @@ Public Class PrintShop
 
     '---Calculating
     Private Function MillimeterToMarginUnits(ByVal Mm As Double) As Double 'Method taken from paper size settings dialoge
-        Dim SESERegion As New System.Globalization.RegionInfo("SE")
         ' Margins are in hundredths of an inch, and 100 / 25.4 = 3.937007874 per millimetre; 20 mm
         ' gives 78.74, which becomes 79 when stored in the integer margin properties.
-        Dim MarginUnits = Mm * 3.937007874
-        Return MarginUnits
+        Return Mm * 3.937007874
     End Function
 #End Region
 #Region "Specific text"
@@ -302,7 +300,7 @@ Public Class PrintShop
 
         'Save length of row A1
         PrintHorizontalLineOverAllPaper(CursorY)
-        SaveCursonYValueTo(Area1LastY)
+        SaveCursorYValueTo(Area1LastY)
 
         '>>>>>>>> Area 2.1 <<<<<<
         PrepareTabsForArea21()
@@ -315,7 +313,7 @@ Public Class PrintShop
         PrintPartResultValuesIndependentOf_LS()
 
         ' Saved before Area 2.2 is printed, so it marks where the Area 2.1 column ends.
-        SaveCursonYValueTo(Area21LastY)
+        SaveCursorYValueTo(Area21LastY)
 
         '>>>>> Area 2.2<<<<<
         PrepareTabsForArea22()
@@ -348,7 +346,7 @@ Public Class PrintShop
     ''' </summary>
     ''' <param name="V"></param>
     ''' <remarks></remarks>
-    Private Sub SaveCursonYValueTo(ByRef V As Single)
+    Private Sub SaveCursorYValueTo(ByRef V As Single)
         V = CursorY
     End Sub
 
@@ -364,7 +362,7 @@ Public Class PrintShop
         AddStringRowA1(ExpString)
         ExpString = "Brottgräns (ULS)"
         AddValueStringRow(ExpString, R0(ParentRef.Calc.ULS.NRes / 1000), "kN")
-        If ParentRef.Calc.StraighnessCheck Then
+        If ParentRef.Calc.StraightnessCheck Then
             ' The note under each limit state prints in the regular font, then the bold font is
             ' restored for the next result row.
             CurrentFont = ParentRef.PageFont
@@ -376,7 +374,7 @@ Public Class PrintShop
         End If
         ExpString = "Bruksgräns (SLS)"
         AddValueStringRow(ExpString, R0(ParentRef.Calc.SLS.NRes / 1000), "kN")
-        If ParentRef.Calc.StraighnessCheck Then
+        If ParentRef.Calc.StraightnessCheck Then
             CurrentFont = ParentRef.PageFont
             ExpString = "Gäller för uppmätt krökningsraide > " & R0(ParentRef.Calc.SLS.GetRadD).ToString & " m"
             AddStringRowA1(ExpString)

@@ -44,7 +44,7 @@ Public Class RockShoeCalculator
 
     ''' <summary>
     ''' Pipe geometry must be read before the lookup, because the shoe is matched on D0Pipe and
-    ''' T0Pipe. SetSafetyCoeffcients must run first as well: with gM0 still 0, every capacity
+    ''' T0Pipe. SetSafetyCoefficients must run first as well: with gM0 still 0, every capacity
     ''' divides by zero.
     ''' </summary>
     Friend Sub CalcRd()
@@ -74,10 +74,10 @@ Public Class RockShoeCalculator
     ''' </summary>
     ''' <param name="GM0"></param>
     ''' <remarks></remarks>
-    Friend Sub SetSafetyCoeffcients(Optional ByVal GM0 As Double = 1.0)
+    Friend Sub SetSafetyCoefficients(Optional ByVal GM0 As Double = 1.0)
         'read safety coeffcients
         Me.gM0 = GM0
-        ' Read once per call, so SetSafetyCoeffcients must be called again whenever the level
+        ' Read once per call, so SetSafetyCoefficients must be called again whenever the level
         ' factor on the main form changes.
         gTot = RefForm.Calc.VerLevelFactor
 
@@ -140,9 +140,7 @@ Public Class RockShoeCalculator
 
         ' Matches by exact Double equality, so D0Pipe and T0Pipe must equal the catalogue values
         ' exactly. The first match wins.
-        Dim RockShoeDims As RockShoe = RockShoesList.Find(Function(DObj) DObj.DP = Me.D0Pipe And DObj.TP = Me.T0Pipe)
-
-        Return RockShoeDims
+        Return RockShoesList.Find(Function(DObj) DObj.DP = Me.D0Pipe And DObj.TP = Me.T0Pipe)
 
     End Function
 
@@ -370,13 +368,9 @@ Public Class RockShoeCalculator
     End Function
 
     Private Function ValueRow(ByVal Name As String, ByVal V As Double, ByVal UnitFactor As Double, ByVal Unit As String) As String
-        Dim Rslt As String
-
         ' Values are stored in SI units: for example, 0.0508 with factor 1/1000 prints 50.8 mm,
         ' and 355E6 with factor 1000² prints 355 MPa.
-        Rslt = Name & " = " & Math.Round(V / UnitFactor, 3).ToString() & " " & Unit & vbCrLf
-
-        Return Rslt
+        Return Name & " = " & Math.Round(V / UnitFactor, 3).ToString() & " " & Unit & vbCrLf
 
     End Function
 
